@@ -591,7 +591,7 @@ Public Class BracketImageFactory
                     ' Both sides of And are evaluated, so the feeder's game is read even when the
                     ' level round is not 1. A first-round slot fed by a BYE game shows "BYE"
                     ' instead of a loser label.
-                    If pBracketNode.getLevelRound = 1 And pBracketNode.getPreviousTopNode.getGame.getGameState = GAME_STATE.IS_BYE Then
+                    If pBracketNode.getLevelRound = 1 And pBracketNode.getPreviousTopNode.getGame.getGameState = GAME_STATE.BYE Then
                         name = "BYE"
                     Else
                         name = "Loser of game " & pBracketNode.getPreviousTopNode.getSequenceId
@@ -618,7 +618,7 @@ Public Class BracketImageFactory
             If pBracketNode.getBottomTeam Is Nothing Then
                 If pBracketNode.getPreviousBottomNode IsNot Nothing Then
                     ' Mirrors the top-slot labelling for the bottom feeder.
-                    If pBracketNode.getLevelRound = 1 And pBracketNode.getPreviousBottomNode.getGame.getGameState = GAME_STATE.IS_BYE Then
+                    If pBracketNode.getLevelRound = 1 And pBracketNode.getPreviousBottomNode.getGame.getGameState = GAME_STATE.BYE Then
                         name = "BYE"
                     Else
                         name = "Loser of game " & pBracketNode.getPreviousBottomNode.getSequenceId

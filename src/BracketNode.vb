@@ -184,7 +184,7 @@ Public Class BracketNode
     End Sub
 
     ''' <summary>
-    ''' False with no game and for any game state other than Winner.HOME or Winner.AWAY, so both
+    ''' False with no game and for any game state other than GAME_STATE.HOME_WIN or GAME_STATE.AWAY_WIN, so both
     ''' isTopWinner and isBottomWinner can be false at once.
     ''' </summary>
     Public Function isTopWinner() As Boolean
@@ -193,9 +193,9 @@ Public Class BracketNode
         If Not ivGame Is Nothing Then
             'Top team could be either home or away for game
             If isTopTeamAtHome() Then
-                lWinner = ivGame.getGameState = Winner.HOME
+                lWinner = ivGame.getGameState = GAME_STATE.HOME_WIN
             Else
-                lWinner = ivGame.getGameState = Winner.AWAY
+                lWinner = ivGame.getGameState = GAME_STATE.AWAY_WIN
             End If
 
         End If
@@ -254,9 +254,9 @@ Public Class BracketNode
         If Not ivGame Is Nothing Then
             'Bottom team could be either home or away for game
             If isBottomTeamAtHome() Then
-                lWinner = ivGame.getGameState = Winner.HOME
+                lWinner = ivGame.getGameState = GAME_STATE.HOME_WIN
             Else
-                lWinner = ivGame.getGameState = Winner.AWAY
+                lWinner = ivGame.getGameState = GAME_STATE.AWAY_WIN
             End If
 
         End If

@@ -136,13 +136,13 @@ Public Class ClipBoard
     End Sub
 
     ''' <summary>
-    ''' A drop only queues the item; if the data has no serializable format, GetData gives Nothing
+    ''' A drop only queues the item; if the data holds no DragDropListItem, GetData gives Nothing
     ''' and the drop is ignored.
     ''' </summary>
     Private Sub ClipBoardList_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ClipBoardList.DragDrop
         'This form only supports mouse moves between items in the Schedule Interface
         Dim lvObject As DragDropListItem
-        lvObject = e.Data.GetData(DataFormats.Serializable)
+        lvObject = e.Data.GetData(GetType(DragDropListItem))
         If Not lvObject Is Nothing Then
             'Data is being dragged from somewhere
             If lvObject.source = DragDropListItem.ITEM_SOURCE.SCHEDULE_INTERFACE Then

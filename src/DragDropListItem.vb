@@ -42,7 +42,7 @@ Public Class DragDropListItem
     End Function
 
     Public Function isDragable() As Boolean
-        Return getGame.isScheduled And Not (getGame.getGameState = Game.GAME_STATE.COMPLETED Or getGame.getGameState = Game.GAME_STATE.DELETED Or getGame.getGameState = Game.GAME_STATE.UNSCHEDULED)
+        Return getGame.isScheduled And Not (getGame.getGameState = GAME_STATE.BYE Or getGame.getGameState = GAME_STATE.NO_GAME)
     End Function
 
     Public Enum ITEM_SOURCE

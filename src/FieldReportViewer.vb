@@ -88,10 +88,10 @@ Public Class FieldReportViewer
                             Else
                                 D.AwayTeam = G.getAwayTeam.Name
                             End If
-                            ' A score is shown only once the game is in play, at halftime or
-                            ' final, so 2 to 1 gives "2-1". Otherwise the row gets blanks to fill
+                            ' A score is shown only once the game has a result (a win or a tie),
+                            ' so 2 to 1 gives "2-1". Otherwise the row gets blanks to fill
                             ' in by hand.
-                            If G.getGameState = Game.eGameState.Final Or G.getGameState = Game.eGameState.Play Or G.getGameState = Game.eGameState.Halftime Then
+                            If G.getGameState = GAME_STATE.HOME_WIN Or G.getGameState = GAME_STATE.AWAY_WIN Or G.getGameState = GAME_STATE.TIE Then
                                 D.Score = CStr(G.getHomeScore) & "-" & CStr(G.getAwayScore)
                             Else
                                 D.Score = "___ - ___"

@@ -1,3 +1,15 @@
+''' <summary>
+''' The game states under one name, with the values of Game's constants.
+''' </summary>
+Public Enum GAME_STATE As Short
+  NO_GAME = Game.NO_GAME
+  UNPLAYED = Game.UNPLAYED
+  TIE = Game.TIE
+  HOME_WIN = Game.HOME_WIN
+  AWAY_WIN = Game.AWAY_WIN
+  BYE = Game.BYE
+End Enum
+
 Public Class Game
   Inherits Object
 

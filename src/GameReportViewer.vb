@@ -67,11 +67,11 @@ Public Class GameReportViewer
                     lGames = .getAllRoundGames
 
                     ' Rounds run from 1 to getHighestRound inclusive, and each round visits every
-                    ' round type from POOL through PLAYOFF. Games are therefore collected by
+                    ' round type from POOL through CONSOLATION_BRACKET. Games are therefore collected by
                     ' round, then type, before sorting.
                     For lRound = 1 To lGames.getHighestRound
                         Dim lType As ROUND_TYPE
-                        For lType = ROUND_TYPE.POOL To ROUND_TYPE.PLAYOFF
+                        For lType = ROUND_TYPE.POOL To ROUND_TYPE.CONSOLATION_BRACKET
                             lRoundGames = lGames.getRoundGames(lRound, lType)
                             For Each lGame In lRoundGames
                                 lData = New GameData
@@ -115,10 +115,10 @@ Public Class GameReportViewer
                                 End If
                                 ' True bye games still reach lList below but never ltemp.
                                 If Not UtilityFunctions.isTrueBYEGame(lDivision, lGame) Then
-                                    ' Completed, forfeited and in-progress games show home-away,
+                                    ' Home wins, away wins and ties show home-away,
                                     ' so scores 3 and 1 give "3-1". Any other state gets blank
                                     ' underscore lines.
-                                    If lGame.getGameState = GameState.COMPLETE Or lGame.getGameState = GameState.FORFEIT Or lGame.getGameState = GameState.IN_PROGRESS Then
+                                    If lGame.getGameState = GAME_STATE.HOME_WIN Or lGame.getGameState = GAME_STATE.AWAY_WIN Or lGame.getGameState = GAME_STATE.TIE Then
                                         lData.Score = lGame.getHomeScore & "-" & lGame.getAwayScore
                                         lobj.Score = lGame.getHomeScore & "-" & lGame.getAwayScore
                                     Else

@@ -142,7 +142,7 @@ Public Class NodeGraphics
             ' Once dashed here, the pen stays dashed for every remaining line of this node. If the
             ' previous game was a home win, the whole bottom half is skipped instead, including
             ' the vertical connector, the result line and the game details.
-            If lPNode.getGame.getGameState = GAME_STATE.NO_RESULT Or lPNode.getGame.getGameState = GAME_STATE.HOME_FORFEIT Then
+            If lPNode.getGame.getGameState = GAME_STATE.UNPLAYED Or lPNode.getGame.getGameState = GAME_STATE.NO_GAME Then
                 lBlackPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
             ElseIf lPNode.getGame.getGameState = GAME_STATE.HOME_WIN Then
                 lCOLOR = True

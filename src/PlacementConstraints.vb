@@ -25,6 +25,10 @@ Public Class PlacementConstraints
     ''' </summary>
     Private ivDivision As Division
 
+    Public Sub New(ByVal pDivision As Division)
+        ivDivision = pDivision
+    End Sub
+
     Public Function getDivision() As Division
         Return ivDivision
     End Function

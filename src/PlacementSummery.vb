@@ -41,6 +41,24 @@ Public Class PlacementSummery
         ivFormResult.ivResult = FormResult.FormResultType.NONE
     End Sub
 
+    ''' <summary>
+    ''' Binds the page to the division: builds its placement engine and the thread that runs it,
+    ''' and shows the engine's starting state.
+    ''' </summary>
+    Public Sub setDivision(ByVal pDivision As Division)
+        ivDivision = pDivision
+        ivPlacementEngine = New GamePlacementEngine(ivDivision, Me)
+        ivPlacementThread = New System.Threading.Thread(AddressOf runPlacement)
+        ivPlacementThread.IsBackground = True
+        initInterface()
+        updateInterface()
+    End Sub
+
+    Private Sub runPlacement()
+        ivPlacementEngine.run()
+        updateInterface()
+    End Sub
+
     Private Sub initInterface()
         ' The maximum is the total game count, so updateInterface can put the placed count
         ' straight into Value. A value above Maximum would throw.

@@ -39,7 +39,7 @@ Public Class Pool
         Dim lReturn As Boolean = True
         While lRound <= ivGames.getHighestRound And lReturn
             For Each lGame As Game In ivGames.getAllGames(lRound)
-                If lGame.getGameState = GAME_STATE.NO_RESULT Then
+                If lGame.getGameState = GAME_STATE.UNPLAYED Then
                     lReturn = False
                 End If
             Next

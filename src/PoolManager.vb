@@ -601,7 +601,7 @@ Public Class PoolManager
                 For Each wGames In wRoundGames.getRoundGames(w, ROUND_TYPE.POOL)
                     ' Only HomeWon, AwayWon and Played count; games in any other state add
                     ' nothing to wins, losses, ties or points.
-                    If wGames.getGameState = GAMESTATE.HomeWon Then
+                    If wGames.getGameState = GAME_STATE.HOME_WIN Then
                         'Home Team Won
                         wPoolSR = wSeedResults.Item(wGames.getHomeTeam.getID)
                         ' Winner and loser both add the game's scores to their scored and
@@ -619,7 +619,7 @@ Public Class PoolManager
                             .ScoredPoints = .ScoredPoints + wGames.getAwayScore
                         End With
 
-                    ElseIf wGames.getGameState = GAMESTATE.AwayWon Then
+                    ElseIf wGames.getGameState = GAME_STATE.AWAY_WIN Then
                         'Away Team Won
                         wPoolSR = wSeedResults.Item(wGames.getAwayTeam.getID)
                         With wPoolSR
@@ -635,7 +635,7 @@ Public Class PoolManager
                             .ScoredPoints = .ScoredPoints + wGames.getHomeScore
                         End With
 
-                    ElseIf wGames.getGameState = GAMESTATE.Played Then
+                    ElseIf wGames.getGameState = GAME_STATE.TIE Then
                         '2 Teams Tied
                         wPoolSR = wSeedResults.Item(wGames.getHomeTeam.getID)
                         ' A Played game with no winner counts as a tie for both teams.
@@ -680,7 +680,7 @@ Public Class PoolManager
                         For Each wGames In wRoundGames.getAllGames
                             'Establish which team Position(Home/Away) our pool team is currently in And determine result
                             If wGames.getHomeTeam.getID = wPoolSR.Team.getID Then
-                                If wGames.getGameState = GAMESTATE.HomeWon Then
+                                If wGames.getGameState = GAME_STATE.HOME_WIN Then
                                     ' Each pair is visited in both orders, so the Is Nothing
                                     ' check keeps Add from being called twice for the same
                                     ' key.
@@ -690,7 +690,7 @@ Public Class PoolManager
                                     If Not wComp.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
                                         wComp.Head2Head.Remove(wGames.getHomeTeam.getID)
                                     End If
-                                ElseIf wGames.getGameState = GAMESTATE.AwayWon Then
+                                ElseIf wGames.getGameState = GAME_STATE.AWAY_WIN Then
                                     If wComp.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
                                         wComp.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getAwayTeam)
                                     End If
@@ -699,14 +699,14 @@ Public Class PoolManager
                                     End If
                                 End If
                             Else
-                                If wGames.getGameState = GAMESTATE.HomeWon Then
+                                If wGames.getGameState = GAME_STATE.HOME_WIN Then
                                     If wComp.Head2Head(wGames.getAwayTeam.getID) Is Nothing Then
                                         wComp.Head2Head.Add(wGames.getAwayTeam.getID, wGames.getAwayTeam)
                                     End If
                                     If Not wPoolSR.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
                                         wPoolSR.Head2Head.Remove(wGames.getHomeTeam.getID)
                                     End If
-                                ElseIf wGames.getGameState = GAMESTATE.AwayWon Then
+                                ElseIf wGames.getGameState = GAME_STATE.AWAY_WIN Then
                                     If wPoolSR.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
                                         wPoolSR.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getAwayTeam)
                                     End If

@@ -295,7 +295,7 @@ Public Class ScheduleInterface
 
         ' Rows dragged within this list get Move and items from elsewhere get Copy. Data that is
         ' not a DragDropListItem leaves the effect unset, so the drop is refused.
-        Dim inItem As DragDropListItem = e.Data.GetData(DataFormats.Serializable)
+        Dim inItem As DragDropListItem = e.Data.GetData(GetType(DragDropListItem))
 
         If Not inItem Is Nothing Then
             If inItem.source = DragDropListItem.ITEM_SOURCE.SCHEDULE_INTERFACE Then
@@ -314,7 +314,7 @@ Public Class ScheduleInterface
     ''' </summary>
     Private Sub GameListView_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles GameListView.DragDrop
 
-        Dim inItem As DragDropListItem = e.Data.GetData(DataFormats.Serializable)
+        Dim inItem As DragDropListItem = e.Data.GetData(GetType(DragDropListItem))
 
         If Not inItem Is Nothing Then
 

@@ -567,7 +567,7 @@ Public Class TournamentController
             End If
          ' A true BYE shows both team strings and locks all inputs. Any other completed game is
          ' shown as Unplayed, also with every input locked.
-         Case GAME_STATE.COMPLETED 'this will happen when the game is a BYE game
+         Case GAME_STATE.BYE 'this will happen when the game is a BYE game
             If UtilityFunctions.isTrueBYEGame(ivCurrDiv, iGame) Then
                Me.HomeWin_RB.Text = getHomeTeamString(ivCurrDiv, iGame)
                Me.AwayWin_RB.Text = getAwayTeamString(ivCurrDiv, iGame)
