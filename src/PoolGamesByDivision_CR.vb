@@ -1,0 +1,16 @@
+''' <summary>
+''' Report document for the PoolGamesByDivision_CR.rpt layout, which GameReportViewer binds to a GameDataset.
+''' </summary>
+Public Class PoolGamesByDivision_CR
+    Inherits CrystalDecisions.CrystalReports.Engine.ReportClass
+
+    Public Overrides Property ResourceName() As String
+        Get
+            Return "PoolGamesByDivision_CR.rpt"
+        End Get
+        Set
+            'Do nothing
+        End Set
+    End Property
+
+End Class
