@@ -45,6 +45,11 @@ Public Class AutoTimeslots : Inherits System.Windows.Forms.Form
         ivFormResult.ivResult = FormResult.FormResultType.NONE
     End Sub
 
+    Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ivFormResult.ivResult = FormResult.FormResultType.CANCELLED
+        Me.Close()
+    End Sub
+
     ''' <summary>
     ''' Copies the cache back to the tournament before closing, so the caller sees the edits once
     ''' ACCEPTED is set.

@@ -81,6 +81,11 @@ Public Class TimeslotForm
         ivFormResult.ivResult = FormResult.FormResultType.NONE
     End Sub
 
+    Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ivFormResult.ivResult = FormResult.FormResultType.CANCELLED
+        Me.Close()
+    End Sub
+
     Private Sub NextButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextButton.Click
         ' Nothing is saved and the form stays open unless every round has at least enough slots of
         ' every type and the organizer accepts any warnings about extras.
