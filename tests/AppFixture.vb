@@ -13,9 +13,12 @@ Public Module AppFixture
             [Global].AppController.setMom(New MotherMDI())
             [Global].AppController.getMom().Show()
         End If
-        [Global].ivTournament = Nothing
         [Global].AppController.isExitingTournament = False
-        [Global].AppController.startApplication()
+        If [Global].ivTournament Is Nothing Then
+            [Global].AppController.startApplication()
+        Else
+            [Global].AppController.unloadTournament(False)
+        End If
         Return [Global].AppController
     End Function
 

@@ -5,4 +5,40 @@ Public Class StartTests
         Dim lIntro As Intro = lApp.getMom().MdiChildren.OfType(Of Intro)().Single()
         Assert.Contains("30 days left on your free trial", lIntro.TrialMessage.Text)
     End Sub
+
+    <Fact>
+    Public Sub NewGoesThroughNameAndPlayAreasToTheDivisionManager()
+        Dim lApp As ApplicationController = startProgram()
+        Using New DialogScript(
+            Sub(f)
+                CType(f, TournSetup).TournNameTextBox.Text = "Spring Cup"
+                CType(f, TournSetup).NextButton.PerformClick()
+            End Sub,
+            DialogScript.click("NextButton"))
+            lApp.getMom().MdiChildren.OfType(Of Intro)().Single().NewButton.PerformClick()
+        End Using
+        Assert.Equal("Spring Cup", [Global].ivTournament.getName())
+        Assert.True([Global].ivTournament.getFieldCollection().Count >= 1)
+        Assert.Single(lApp.getMom().MdiChildren.OfType(Of DivisionManager)())
+    End Sub
+
+    <Fact>
+    Public Sub ExitWithUnsavedChangesAsksAndCancelKeepsTheTournament()
+        Dim lApp As ApplicationController = startProgram()
+        [Global].ivTournament = New Tournament()
+        [Global].ivTournament.setFieldCollection(New FieldCollection)
+        lApp.switchToMode(APPLICATION_MODE.DIVISION_MANAGER)
+        [Global].ivTournament.setDirty(True)
+        Dim lScript As New DialogScript(DialogScript.answer(DialogResult.Cancel))
+        Using lScript
+            Assert.False(lApp.unloadTournament(True))
+        End Using
+        Assert.StartsWith("MessageBoxForm", lScript.Shown.Single())
+        Assert.Contains("Cancel", lScript.Shown.Single())
+        Assert.NotNull([Global].ivTournament)
+        Using New DialogScript(DialogScript.answer(DialogResult.No))
+            Assert.True(lApp.unloadTournament(True))
+        End Using
+        Assert.Null([Global].ivTournament)
+    End Sub
 End Class
