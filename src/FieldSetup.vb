@@ -97,8 +97,6 @@ Partial Public Class FieldSetup
 
         End If
 
-        FieldNameDataGrid.DataSource = ivTournament.getFieldCollection
-
         ' The style is applied only if this matches the name of the bound list; otherwise the grid
         ' falls back to default columns.
         lvColumnStyle.MappingName = "FieldCollection"
@@ -127,6 +125,8 @@ Partial Public Class FieldSetup
 
         lvColumnStyle.GridColumnStyles.Add(lvTextBoxColumnStyle)
 
+        ' Bound only once the style is complete, so the grid builds its columns from it.
+        FieldNameDataGrid.DataSource = ivTournament.getFieldCollection
         FieldNameDataGrid.Refresh()
     End Sub
 
