@@ -270,6 +270,7 @@ Public Class ClipBoard
                 'Verify that user wishes to delete the time slot
                 lvItem = ClipBoardList.SelectedItems.Item(0)
                 UtilityFunctions.removeTimeSlot(lvItem.getTimeSlot)
+                [Global].ivTournament.setDirty(True)
                 fillGrid()
             End If
         End If
