@@ -72,6 +72,11 @@ Public Class PlacementSummery
     ' updateInterface() - this function processes/updates messages/displays for the AI thread being run. updateInterface()
     '   is called by the function that starts the ivPlacementThread function.
     Public Sub updateInterface()
+        ' The engine's thread calls this; the form is updated on its own thread (Mono fails otherwise).
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf updateInterface))
+            Return
+        End If
         ' This variable holds the placed count here and is reused for the unplaced count in the
         ' completion branch.
         Dim numGamesPlacedShort As Int16 = ivPlacementEngine.getPlacementStats().getNumPlacedGames()
