@@ -210,7 +210,9 @@ Public Class PlacementSummery
             ViewTimeslotsButton.Enabled = False
             ivPlacementThread.Start()
         Else
-            If ivPlacementThread.ThreadState = System.Threading.ThreadState.Suspended Then
+            ' Suspended from this thread while it waits for the form, the engine's thread shows
+            ' SuspendRequested (and Background) until it runs again.
+            If (ivPlacementThread.ThreadState And (Threading.ThreadState.Suspended Or Threading.ThreadState.SuspendRequested)) <> 0 Then
                 MainMessageLabel.Text = "Game placement has been resumed. Scheduling..."
                 EngineStatusLabel.ForeColor = Color.DarkGreen
                 EngineStatusLabel.Text = "- [running]"
