@@ -97,8 +97,6 @@ Partial Public Class FieldSetup
 
         End If
 
-        FieldNameDataGrid.DataSource = ivTournament.getFieldCollection
-
         ' The style is applied only if this matches the name of the bound list; otherwise the grid
         ' falls back to default columns.
         lvColumnStyle.MappingName = "FieldCollection"
@@ -126,6 +124,9 @@ Partial Public Class FieldSetup
         lvTextBoxColumnStyle.Width = FieldNameDataGrid.Width - (lvColumnStyle.RowHeaderWidth + lvColumnStyle.GridColumnStyles("ID").Width) - 10
 
         lvColumnStyle.GridColumnStyles.Add(lvTextBoxColumnStyle)
+
+        ' Bound once the style has its columns: Mono's grid shows no rows for columns added later.
+        FieldNameDataGrid.DataSource = ivTournament.getFieldCollection
 
         FieldNameDataGrid.Refresh()
     End Sub
@@ -167,6 +168,9 @@ Partial Public Class FieldSetup
                 If lvIndex > 0 Then
                     FieldNameDataGrid.CurrentRowIndex = lvIndex - 1
                 End If
+                ' A row picked by its header stays selected in Mono's grid, which then fails on the
+                ' next click once the row is gone.
+                FieldNameDataGrid.UnSelect(lvIndex)
                 ivTournament.getFieldCollection.RemoveAt(lvIndex)
                 ' If the last area was removed, the refresh creates a new default one, so the grid
                 ' never ends up empty.

@@ -73,8 +73,6 @@ Partial Public Class TeamNames
             ivDivision.getTeamCollection.sortBySeed()
         End If
 
-        TeamNamesDataGrid.DataSource = ivDivision.getTeamCollection()
-
         'A TableStyle maps a DataSource to a DataGrid
         'It uses as a collection of DataGridColumns which it
         'uses to map each column within the DataSource to
@@ -147,6 +145,9 @@ Partial Public Class TeamNames
         ' pools, 294 - 5 - 40 - 45 - 10 = 194, and with neither, 279; this is computed once at
         ' load and is not recomputed when the anchored grid is resized.
         aTableStyle.GridColumnStyles("Name").Width() = TeamNamesDataGrid.Width() - aTableStyle.RowHeaderWidth - aSeedWidth - aPoolNameWidth - 10
+
+        ' Bound once the style has its columns: Mono's grid shows no rows for columns added later.
+        TeamNamesDataGrid.DataSource = ivDivision.getTeamCollection()
 
     End Sub
 
