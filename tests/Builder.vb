@@ -10,6 +10,8 @@
 ''' </summary>
 Public Module Builder
     Public ReadOnly Day1 As New Date(2030, 6, 1)
+    ''' <summary>The summary page's message after each placement since newTournament.</summary>
+    Public Summaries As New List(Of String)
 
     ''' <summary>The tournament "Cup"; getDivisions() holds "Pools", then "Knockout".</summary>
     Public Function cup() As Tournament
@@ -22,6 +24,7 @@ Public Module Builder
     ''' <summary>From the program's start: File > New with the name and two play areas.</summary>
     Public Sub newTournament(ByVal pName As String)
         Dim lApp As ApplicationController = startProgram()
+        Summaries.Clear()
         Using New DialogScript(
             Sub(f)
                 CType(f, TournSetup).TournNameTextBox.Text = pName
@@ -41,7 +44,7 @@ Public Module Builder
 
     ''' <summary>Create Division in the division manager, each page answered by pPage.</summary>
     Public Function newDivision(ByVal pPage As Action(Of Form)) As Division
-        Using lScript As New DialogScript(Enumerable.Repeat(pPage, 30).ToArray())
+        Using lScript As New DialogScript(Enumerable.Repeat(pPage, 60).ToArray())
             divisionManager().NewButton.PerformClick()
         End Using
         Return CType([Global].ivTournament.getDivisions()(getDivisionCount() - 1), Division)
@@ -81,16 +84,20 @@ Public Module Builder
                        CType(f.Controls.Find(pTime, True)(0), RadioButton).Checked = True
                    ElseIf TypeOf f Is AutoTimeslots Then
                        Dim a As AutoTimeslots = f
-                       For lField As Integer = 0 To 1
-                           a.FieldListBox.SelectedIndex = lField
-                           For lDay As Integer = 0 To 2
-                               addOpening(a.MonthCalendar1, a.AxDTPicker1, a.AxDTPicker2, a.AddButton, Day1.AddDays(lDay).AddHours(8), 6)
+                       ' Openings are added once: the page keeps them when it is shown again.
+                       If CInt(a.TotalLabel.Text) < CInt(a.ReqLabel.Text) Then
+                           For lField As Integer = 0 To 1
+                               a.FieldListBox.SelectedIndex = lField
+                               For lDay As Integer = 0 To 2
+                                   addOpening(a.MonthCalendar1, a.AxDTPicker1, a.AxDTPicker2, a.AddButton, Day1.AddDays(lDay).AddHours(8), 6)
+                               Next
                            Next
-                       Next
+                       End If
                    ElseIf TypeOf f Is TimeslotForm Then
                        roundByRound(f)
                    ElseIf TypeOf f Is PlacementSummery Then
                        place(f)
+                       Summaries.Add(CType(f, PlacementSummery).MainMessageLabel.Text)
                        Using New DialogScript(DialogScript.answer(DialogResult.Yes))
                            CType(f, PlacementSummery).OKButton.PerformClick()
                        End Using
@@ -133,9 +140,14 @@ Public Module Builder
 
     ''' <summary>Clicks Start on the summary page and waits until placement has ended.</summary>
     Public Sub place(ByVal s As PlacementSummery)
-        Dim lEnd As Date = Now.AddSeconds(60)
         s.StartButton.PerformClick()
-        Do Until (s.OKButton.Enabled And Not s.StartButton.Enabled) Or Now > lEnd
+        pumpUntil(Function() s.OKButton.Enabled And Not s.StartButton.Enabled)
+    End Sub
+
+    ''' <summary>Lets the forms run until pDone gives True, or a minute has gone.</summary>
+    Public Sub pumpUntil(ByVal pDone As Func(Of Boolean))
+        Dim lEnd As Date = Now.AddSeconds(60)
+        Do Until pDone() Or Now > lEnd
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop

@@ -14,6 +14,10 @@ Public Class DialogScript
         For Each lStep In pSteps
             ivSteps.Enqueue(lStep)
         Next
+        ' Forms already open are not new: a script made inside a step leaves that step's form alone.
+        For Each lForm As Form In Application.OpenForms
+            ivSeen.Add(lForm)
+        Next
         ivTimer.Start()
     End Sub
 
