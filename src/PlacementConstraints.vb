@@ -680,7 +680,8 @@ SkipInnerCode:
         End If
 
         ' A pool game has no bracket node. Its forward threads are those of each bracket node the
-        ' pool manager ties to its pool, gathered by recursion on those nodes' games.
+        ' pool manager ties to its pool, gathered by recursion on those nodes' games, each led by
+        ' that node's own game, the pool team's first bracket game.
         If lvNode Is Nothing Then
             Dim lvPool As Pool = ivDivision.getPoolManager.getPool(pGame)
 
@@ -689,19 +690,23 @@ SkipInnerCode:
 
             lvReturnVal = New ArrayList
             For Each lvNode In lvTiedBracketNodes
-                lvReturnVal.AddRange(getForwardBracketGameThreads(lvNode.getGame))
+                For Each lvThread In getForwardBracketGameThreads(lvNode.getGame)
+                    lvThread.Insert(0, lvNode.getGame)
+                    lvReturnVal.Add(lvThread)
+                Next
             Next
             Return lvReturnVal
         Else
             ' Walks the winners' path to its end. At each node that also has a loser node, a copy
-            ' of the path so far is extended with the loser node's winners' path and stored as its
-            ' own thread. Example: A wins to B wins to C, and A's loser node L wins to M; the
-            ' threads are [M] and [B, C].
+            ' of the path so far is extended with the loser node's game and its winners' path and
+            ' stored as its own thread. Example: A wins to B wins to C, and A's loser node L wins
+            ' to M; the threads are [L, M] and [B, C].
             Do While lvNode.getWinnerNode Is Nothing = False
                 If lvNode.getLoserNode Is Nothing = False Then
                     'Lowly game is a bracket game
                     Dim lvTempThread As ArrayList = New ArrayList(lvThread)
 
+                    lvTempThread.Add(lvNode.getLoserNode.getGame)
                     addWinsToThread(lvTempThread, lvNode.getLoserNode)
                     lvReturnVal.Add(lvTempThread)
                 End If

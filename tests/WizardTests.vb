@@ -185,6 +185,68 @@ Public Class WizardTests
                      [Global].ivTournament.getDivisions().Cast(Of Division).SelectMany(Function(d) d.getTeamCollection().Cast(Of Team).OrderBy(Function(t) t.Seed)).Select(Function(t) t.Name & " " & t.Seed))
     End Sub
 
+    ''' <summary>
+    ''' The rule checks on the Cup's pool-and-bracket division and on a double-elimination one:
+    ''' per-day caps and rest for pool, winners and consolation games, each part with its own rest.
+    ''' A cap counts every game a team may play that day, pool and bracket alike.
+    ''' </summary>
+    <Fact>
+    Public Sub PlacementRulesKeepCapsAndRestForEachPart()
+        Dim lPools As Division = Builder.cup().getDivisions()(0)
+        Dim lRules As PlacementConstraints = lPools.getPlacementConstraints()
+        lRules.setPoolPlayMinTimeBetween(New TimeSpan(0, 30, 0))
+        lRules.setWinBracketMinTimeBetween(New TimeSpan(1, 30, 0))
+        Dim lTeam As Team = lPools.getTeamCollection()(0)
+        Dim lGames As List(Of Game) = lPools.getPoolManager().getPool(lTeam).getRoundGamesCollection().getAllGames().Cast(Of Game).Where(Function(g) g.hasTeam(lTeam)).OrderBy(Function(g) g.getTimeSlot().getTime()).ToList()
+        Dim lDay1 As Date = lGames(0).getTimeSlot().getTime().Date
+        Dim lOnDay2 As Date = lGames(2).getTimeSlot().getTime()
+        Dim lFinal As BracketNode = lPools.getBracket().getWinningNode()
+        Dim lSemiGame As Game = lFinal.getPreviousTopNode().getGame()
+        Dim lSemi As Date = lSemiGame.getTimeSlot().getTime()
+        Assert.Equal("Possible for 2 games per day to be exceeded in pool play.", outcome(lRules.doesExceedMaxGames(lGames(2), slot(lDay1.AddHours(13)), False)))
+        Assert.Equal("Possible for team to not rest the required 0 hours and 30 minutes.", outcome(lRules.hasEnoughRestTime(slot(lOnDay2.AddMinutes(89)), lGames(0), lGames(2), False)))
+        Assert.Equal("", outcome(lRules.hasEnoughRestTime(slot(lOnDay2.AddMinutes(90)), lGames(0), lGames(2), False)))
+        Assert.Equal("", outcome(lRules.hasEnoughRestTime(slot(lOnDay2.AddMinutes(-90)), lGames(0), lGames(2), False)))
+        Assert.Equal("Team can't be 2 places at the same time.", outcome(lRules.hasEnoughRestTime(slot(lOnDay2), lGames(0), lGames(2), False)))
+        ' A second pool game on the semi-finals' day makes three games that day for a semi-finalist.
+        Assert.Equal("Possible for 2 games per day to be exceeded in winners bracket.", outcome(lRules.doesExceedMaxGames(lGames(0), slot(lOnDay2.Date.AddHours(6)), False)))
+        Assert.Equal("Possible for team to not rest the required 1 hours and 30 minutes.", outcome(lRules.hasEnoughRestTime(slot(lSemi.AddMinutes(149)), lFinal.getGame(), lSemiGame, False)))
+        Assert.Equal("Possible for 2 games per day to be exceeded in winners bracket.", outcome(lRules.withinConstraints(lFinal.getGame(), slot(lSemi.AddHours(3)), False)))
+        Assert.Equal("", outcome(lRules.withinConstraints(lFinal.getGame(), slot(lSemi.AddDays(2)), False)))
+
+        ' Double elimination, 4 teams: games 1 and 2 lose into game 4, whose winner plays game 5.
+        Builder.newTournament("Cup")
+        Dim lPage As Action(Of Form) = Builder.wizard("Double", "BracketRadioBt", 4, "NoneRB")
+        Dim lDouble As Division = Builder.newDivision(Sub(f)
+                                                          If TypeOf f Is BracketSetup Then CType(f, BracketSetup).DoubleEliminationRB.Checked = True
+                                                          lPage(f)
+                                                      End Sub)
+        lRules = lDouble.getPlacementConstraints()
+        lRules.setLossBracketMinTimeBetween(New TimeSpan(0, 45, 0))
+        Dim lGame As Func(Of Integer, Game) = Function(i) lDouble.GameGetter.getAllRoundGames().getAllGames().Cast(Of Game).Single(Function(g) g.getID() = i)
+        lGame(4).setTimeSlot(slot(Builder.Day1.AddHours(10)))
+        lGame(5).setTimeSlot(slot(Builder.Day1.AddHours(13)))
+        Assert.Equal("Possible for team to not rest the required 0 hours and 45 minutes.", outcome(lRules.hasEnoughRestTime(slot(Builder.Day1.AddMinutes(10 * 60 + 104)), lGame(5), lGame(4), False)))
+        ' Losing game 1 that morning would mean games 4 and 5 the same day.
+        Assert.Equal("Possible for 2 games per day to be exceeded in consolation bracket.", outcome(lRules.doesExceedMaxGames(lGame(1), slot(Builder.Day1.AddHours(7)), False)))
+        lGame(1).setTimeSlot(slot(Builder.Day1.AddHours(7)))
+        Assert.Equal("Possible for 2 games per day to be exceeded in consolation bracket.", outcome(lRules.doesExceedMaxGames(lGame(5), slot(Builder.Day1.AddHours(13)), False)))
+        Assert.Equal("", outcome(lRules.doesExceedMaxGames(lGame(5), slot(Builder.Day1.AddDays(1)), False)))
+    End Sub
+
+    Private Shared Function slot(ByVal pTime As Date) As TimeSlot
+        Dim lSlot As New TimeSlot
+        lSlot.setTime(pTime)
+        lSlot.setField([Global].ivTournament.getFieldCollection().item(0))
+        Return lSlot
+    End Function
+
+    ''' <summary>The rule check's messages, or "" when it passes.</summary>
+    Private Shared Function outcome(ByVal pResult As PlacementResult) As String
+        Assert.Equal(pResult.success, pResult.getMessages().Count = 0)
+        Return String.Join(" ", pResult.getMessages().Cast(Of String))
+    End Function
+
     ''' <summary>The text of a message box (Mono's MessageBoxForm keeps it in a field).</summary>
     Private Shared Function messageOf(ByVal pBox As Form) As String
         pBox.DialogResult = DialogResult.OK
