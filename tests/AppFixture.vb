@@ -12,6 +12,16 @@ Public Module AppFixture
             [Global].AppController = New ApplicationController
             [Global].AppController.setMom(New MotherMDI())
             [Global].AppController.getMom().Show()
+            ' The main window and the forms it owns are still alive when the test domain unloads;
+            ' disposed then by the finalizer, Mono's forms reach for their owner and the runner
+            ' fails after the last test. Their finalizers are left out.
+            AddHandler AppDomain.CurrentDomain.DomainUnload,
+                Sub()
+                    Dim lMom As Form = [Global].AppController.getMom()
+                    For Each lForm As Form In lMom.OwnedForms.Concat(lMom.MdiChildren).Concat({lMom})
+                        GC.SuppressFinalize(lForm)
+                    Next
+                End Sub
         End If
         [Global].AppController.isExitingTournament = False
         If [Global].ivTournament Is Nothing Then
