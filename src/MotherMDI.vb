@@ -42,11 +42,9 @@ Public Class MotherMDI
     Private Sub MotherMDI_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Closing fires for both the Exit item and the window's close box. If
         ' unloadTournament(True) returns False, the close is cancelled and the window stays open.
-        ' Otherwise Application.Exit closes every application window.
+        ' Otherwise the main window closes, which ends Application.Run and the program.
         If AppController.unloadTournament(True) = False Then
             e.Cancel = True
-        Else
-            Application.Exit()
         End If
     End Sub
 

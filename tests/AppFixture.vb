@@ -8,7 +8,7 @@ Imports System.IO
 ''' </summary>
 Public Module AppFixture
     Public Function startProgram() As ApplicationController
-        If [Global].AppController Is Nothing Then
+        If [Global].AppController Is Nothing OrElse [Global].AppController.getMom().IsDisposed Then
             [Global].AppController = New ApplicationController
             [Global].AppController.setMom(New MotherMDI())
             [Global].AppController.getMom().Show()

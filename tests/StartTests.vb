@@ -23,22 +23,23 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ExitWithUnsavedChangesAsksAndCancelKeepsTheTournament()
+    Public Sub ExitWithUnsavedChangesAsksAndCancelKeepsTheProgramOpen()
         Dim lApp As ApplicationController = startProgram()
         [Global].ivTournament = New Tournament()
         [Global].ivTournament.setFieldCollection(New FieldCollection)
         lApp.switchToMode(APPLICATION_MODE.DIVISION_MANAGER)
-        [Global].ivTournament.setDirty(True)
         Dim lScript As New DialogScript(DialogScript.answer(DialogResult.Cancel))
         Using lScript
-            Assert.False(lApp.unloadTournament(True))
+            lApp.getMom().menuItem_Exit.PerformClick()
         End Using
         Assert.StartsWith("MessageBoxForm", lScript.Shown.Single())
         Assert.Contains("Cancel", lScript.Shown.Single())
+        Assert.False(lApp.getMom().IsDisposed)
         Assert.NotNull([Global].ivTournament)
         Using New DialogScript(DialogScript.answer(DialogResult.No))
-            Assert.True(lApp.unloadTournament(True))
+            lApp.getMom().menuItem_Exit.PerformClick()
         End Using
+        Assert.True(lApp.getMom().IsDisposed)
         Assert.Null([Global].ivTournament)
     End Sub
 End Class
