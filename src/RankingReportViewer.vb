@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Shows the pool standings of every division with pools in the embedded report viewer, one row per
-''' team in the order getPoolSeedResults returns, with the fields of the controller's pool rank list.
+''' team, pool by pool in the order getPoolSeedResults returns, with the fields of the controller's
+''' pool rank list.
 ''' Print and Export act on the shown report, and a viewer refresh reloads the standings.
 ''' </summary>
 Public Class RankingReportViewer
@@ -15,6 +16,8 @@ Public Class RankingReportViewer
         Dim lName As String
         Dim lDivision As Division
         Dim lSeedResult As PoolSeedResult
+        Dim lPool As Pool
+        Dim lResults As ArrayList
         Dim lReportDoc As New CrystalDecisions.CrystalReports.Engine.ReportDocument
 
         For Each lName In New String() {"Division", "Rank", "From Pool", "Team", "Record", "Rank Points", "H2H", "Offense Scored", "Defense Allowed"}
@@ -22,14 +25,20 @@ Public Class RankingReportViewer
         Next
         For Each lDivision In ivTournament.getDivisions
             If lDivision.hasPools AndAlso lDivision.getPoolManager IsNot Nothing Then
-                For Each lSeedResult In lDivision.getPoolManager.getPoolSeedResults
-                    ' As in the pool rank list: "out" for a team without a bracket seed, and the
-                    ' record as wins-losses-ties.
-                    lTable.Rows.Add(lDivision.Name, IIf(lSeedResult.BracketSeed > 0, CStr(lSeedResult.BracketSeed), "out"), _
-                        lSeedResult.FromPool.Name, lSeedResult.Team.Name, _
-                        CStr(lSeedResult.Wins) & "-" & CStr(lSeedResult.Losses) & "-" & CStr(lSeedResult.Ties), _
-                        CStr(lSeedResult.RankingPoints), CStr(lSeedResult.Head2Head.Keys.Count), _
-                        CStr(lSeedResult.ScoredPoints), CStr(lSeedResult.AllowedPoints))
+                lResults = lDivision.getPoolManager.getPoolSeedResults
+                ' Each pool's teams together, in the order of the seed results.
+                For Each lPool In lDivision.getPoolManager
+                    For Each lSeedResult In lResults
+                        If lSeedResult.FromPool Is lPool Then
+                            ' As in the pool rank list: "out" for a team without a bracket seed,
+                            ' and the record as wins-losses-ties.
+                            lTable.Rows.Add(lDivision.Name, IIf(lSeedResult.BracketSeed > 0, CStr(lSeedResult.BracketSeed), "out"), _
+                                lSeedResult.FromPool.Name, lSeedResult.Team.Name, _
+                                CStr(lSeedResult.Wins) & "-" & CStr(lSeedResult.Losses) & "-" & CStr(lSeedResult.Ties), _
+                                CStr(lSeedResult.RankingPoints), CStr(lSeedResult.Head2Head.Keys.Count), _
+                                CStr(lSeedResult.ScoredPoints), CStr(lSeedResult.AllowedPoints))
+                        End If
+                    Next
                 Next
             End If
         Next

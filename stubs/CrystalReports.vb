@@ -1,7 +1,8 @@
 ' Stand-in for the Crystal Reports runtime (CrystalDecisions.* assemblies), holding only the members
 ' this program uses. The .rpt layouts are not available, so no layout is rendered: the viewer shows
-' the rows of the report's data set in a plain grid, prints them as a plain table and exports them
-' as CSV text.
+' the rows of the report's data set in a plain grid, in the order and selection that the layout's
+' name gives (by play area, by date, by division, pool games only), prints them as a plain table and
+' exports them as CSV text.
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Drawing.Printing
@@ -123,10 +124,26 @@ Namespace Global.CrystalDecisions.Windows.Forms
             End Set
         End Property
 
+        ''' <summary>
+        ''' In place of each .rpt layout's grouping and record selection: the sort and the row filter
+        ''' of its rows, by the report's resource name.
+        ''' </summary>
+        Private Shared ReadOnly Layouts As New Dictionary(Of String, String()) From {
+            {"GamesByPlayArea_CR.rpt", {"PlayingArea, GameTime", ""}},
+            {"GameByDate_CR.rpt", {"GameTime, PlayingArea", ""}},
+            {"GamesByDivision_CR.rpt", {"DivisionName, GameTime, PlayingArea", ""}},
+            {"PoolGamesByDivision_CR.rpt", {"DivisionName, GameTime, PlayingArea", "GameType = 'pool play'"}},
+            {"TimeslotsByPlayArea_CR.rpt", {"AreaName, GameTime", ""}},
+            {"TimeslotsByDate_CR.rpt", {"GameTime, AreaName", ""}},
+            {"TimeslotsByDivision_CR.rpt", {"Division, GameTime, AreaName", ""}}}
+
         Private Function getTable() As DataTable
             Dim lDoc As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(ivSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
             If lDoc Is Nothing OrElse lDoc.DataSource Is Nothing OrElse lDoc.DataSource.Tables.Count = 0 Then Return Nothing
-            Return lDoc.DataSource.Tables(0)
+            Dim lLayout() As String = Nothing
+            If TypeOf lDoc Is CrystalDecisions.CrystalReports.Engine.ReportClass Then Layouts.TryGetValue(CType(lDoc, CrystalDecisions.CrystalReports.Engine.ReportClass).ResourceName, lLayout)
+            If lLayout Is Nothing Then Return lDoc.DataSource.Tables(0)
+            Return New DataView(lDoc.DataSource.Tables(0), lLayout(1), lLayout(0), DataViewRowState.CurrentRows).ToTable()
         End Function
 
         ''' <summary>
