@@ -89,6 +89,7 @@ Namespace Global.CrystalDecisions.Windows.Forms
             ivGrid.Dock = DockStyle.Fill
             ivGrid.ReadOnly = True
             ivGrid.AllowUserToAddRows = False
+            ivGrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
             ivPrintItem = ivBar.Items.Add("Print", Nothing, Sub() PrintReport())
             ivExportItem = ivBar.Items.Add("Export", Nothing, Sub() ExportReport())
             ivBar.Items.Add("Refresh", Nothing, Sub() RaiseEvent ReportRefresh(Me, New ViewerEventArgs))
