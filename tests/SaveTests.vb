@@ -40,6 +40,26 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub AFailedSaveRestoresTheFileFromItsBackupAndKeepsTheChangesUnsaved()
+        Builder.newTournament("Cup")
+        Dim lFile As String = tempFile("cup.trn")
+        [Global].ivTournament.setSavedFilePath(lFile)
+        Using New DialogScript(DialogScript.answer(DialogResult.No))
+            Assert.True([Global].AppController.saveTournament(False))
+        End Using
+        File.WriteAllText(lFile, "damaged")
+        [Global].ivTournament.setDirty(True)
+        Dim lMessage As String = ""
+        Using New DialogScript(Sub(f) lMessage = message(f))
+            Assert.False([Global].AppController.saveTournament(False))
+        End Using
+        Assert.StartsWith("Problem saving " & lFile, lMessage)
+        Assert.EndsWith("Backup file has been restored.", lMessage)
+        Assert.Equal("damaged", File.ReadAllText(lFile))
+        Assert.True([Global].ivTournament.isDirty())
+    End Sub
+
+    <Fact>
     Public Sub AFileThatIsNotATournamentEndsInTheProblemOpeningMessage()
         startProgram()
         Dim lFile As String = tempFile("notes.trn")
