@@ -14,7 +14,7 @@ Public Class SaveTests
         Next
         lTC.DivisionList.SelectedIndex = 1
         enter(lTC, 0, 0, 2, lTC.AwayWin_RB)
-        Using lScript As New DialogScript(saveAsDialog(lFile), DialogScript.answer(DialogResult.No))
+        Using New DialogScript(saveAsDialog(lFile), DialogScript.answer(DialogResult.No))
             lMom.menuItem_SaveAs.PerformClick()
         End Using
         Assert.False(lCup.isDirty())
