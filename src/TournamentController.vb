@@ -228,9 +228,9 @@ Public Class TournamentController
       If Me.BracketDisplayRB.Checked Then
          Me.BracketDisplayPanel.Visible = True
          Me.PoolDisplayPanel.Visible = False
-         'if the division has a bracket, set the round list to the division's rounds
+         'if a pool round is shown, set the round list to the division's first bracket round
          'thus resetting the game list
-         If ivCurrDiv.getBracket.getFirstRoundNumber > 0 Then
+         If ivCurrRound < ivCurrDiv.getBracket.getFirstRoundNumber Then
             Me.RoundList.SelectedIndex = ivCurrDiv.getBracket.getFirstRoundNumber - 1
          End If
       Else
