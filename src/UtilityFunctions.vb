@@ -1080,7 +1080,7 @@ ByVal ValueName As String) As String
         Dim i As Integer
         Dim j As Integer
         i = 0
-        Do While i < pSource.Height
+        Do While i + Int(BracketImageFactory.DETAIL_FONT_SIZE * 1.5) < pSource.Height
             j = 0
             Do While j < pSource.Width
                 lResultImage = New System.Drawing.Bitmap(pWidth, pHeight)
