@@ -248,4 +248,52 @@ Public Class ControllerTests
         Assert.Equal(4, lPrint.Pages.Count)
         Assert.Equal(Color.Black.ToArgb, lPrint.Pages(0).GetPixel(50 + 166, 50 + 120).ToArgb)
     End Sub
+
+    ''' <summary>
+    ''' Sets pResults (home, score, away, score, ...) on the games of pool pPool and gives its teams
+    ''' in rank order (four from each pool seeded, so every rank shows).
+    ''' </summary>
+    Private Shared Function ranks(ByVal pDiv As Division, ByVal pPool As Short, ByVal ParamArray pResults() As Object) As String
+        For i As Integer = 0 To pResults.Length - 1 Step 4
+            For Each g As Game In pDiv.getPoolManager.getPool(pPool).getRoundGamesCollection.getAllGames(1)
+                If teamName(g.getHomeTeam) = pResults(i) And teamName(g.getAwayTeam) = pResults(i + 2) Then
+                    g.setHomeScore(pResults(i + 1))
+                    g.setAwayScore(pResults(i + 3))
+                    g.setGameState(If(pResults(i + 1) > pResults(i + 3), GAME_STATE.HOME_WIN, If(pResults(i + 1) < pResults(i + 3), GAME_STATE.AWAY_WIN, GAME_STATE.TIE)))
+                End If
+            Next
+        Next
+        pDiv.getPoolManager.getPoolSettings.setNumberOfPoolWinners(4)
+        Return String.Join(", ", pDiv.getPoolManager.getPoolSeedResults.Cast(Of PoolSeedResult).Where(Function(r) r.FromPool.ID = pPool).OrderBy(Function(r) r.BracketSeed).Select(Function(r) r.Team.Name))
+    End Function
+
+    <Fact>
+    Public Sub TieBreakerDecidesWhenPointsAndHeadToHeadAreLevel()
+        Dim lDiv As Division = cup()
+        ' Team 1 and Team 6 tie each other and have 7 points each; Team 1 scored 10 and allowed 6,
+        ' Team 6 scored 3 and allowed 1.
+        Dim lTied As Object() = {"Team 1", 5, "Team 8", 3, "Team 6", 1, "Team 1", 1, "Team 1", 4, "Team 4", 2,
+                                 "Team 8", 0, "Team 6", 1, "Team 4", 1, "Team 8", 0, "Team 6", 1, "Team 4", 0}
+        Assert.Equal("Team 1, Team 6, Team 4, Team 8", ranks(lDiv, 1, lTied))
+        lDiv.getPoolManager.getPoolSettings.setTieBreakerStyle(TIEBREAKER_TYPE.LEAST_POINTS_AGAINST)
+        Assert.Equal("Team 6, Team 1, Team 4, Team 8", ranks(lDiv, 1))
+        ' Team 1, 6 and 8 each beat one of the others (6 points, one head-to-head win each): most
+        ' points for, then fewest against (Team 6 and Team 8 both scored 2).
+        lDiv.getPoolManager.getPoolSettings.setTieBreakerStyle(TIEBREAKER_TYPE.MOST_POINTS_FOR)
+        Assert.Equal("Team 1, Team 6, Team 8, Team 4", ranks(lDiv, 1, "Team 1", 8, "Team 8", 0, "Team 6", 1, "Team 1", 0, "Team 1", 5, "Team 4", 0,
+                                                            "Team 8", 1, "Team 6", 0, "Team 4", 0, "Team 8", 1, "Team 6", 1, "Team 4", 0))
+    End Sub
+
+    <Fact>
+    Public Sub PointsForWinLossAndTieComeFromThePoolSettings()
+        Dim lDiv As Division = cup()
+        Assert.Equal("Team 3, Team 2, Team 7, Team 5", ranks(lDiv, 2, Pool2))
+        ' With a tie worth a win, Team 2 (1-0-2) draws level with Team 3 (2-0-1) and scored more.
+        lDiv.getPoolManager.getPoolSettings.PointsForTie = 3
+        Assert.Equal("Team 2, Team 3, Team 7, Team 5", ranks(lDiv, 2))
+        ' Three losses worth 3 each put Team 5 on top; Team 3 beat Team 7, both on 7 points.
+        lDiv.getPoolManager.getPoolSettings.PointsForTie = 1
+        lDiv.getPoolManager.getPoolSettings.PointsForLoss = 3
+        Assert.Equal("Team 5, Team 3, Team 7, Team 2", ranks(lDiv, 2))
+    End Sub
 End Class
