@@ -15,16 +15,18 @@ Public Class ControllerTests
                                                  "Team 8", 1, "Team 6", 0, "Team 4", 2, "Team 8", 1, "Team 6", 1, "Team 4", 0}
     Private Shared ReadOnly Pool2 As Object() = {"Team 2", 2, "Team 7", 2, "Team 5", 0, "Team 2", 3, "Team 2", 1, "Team 3", 1,
                                                  "Team 7", 4, "Team 5", 0, "Team 3", 2, "Team 7", 0, "Team 5", 0, "Team 3", 1}
+    ' Both pools, the semi-finals (games 13 and 14) and the final: Team 3 beats Team 2.
+    Private Shared ReadOnly All As Object() = Pool1.Concat(Pool2).Concat({"Team 6", 1, "Team 2", 3, "Team 3", 2, "Team 1", 1, "Team 2", 0, "Team 3", 4}).ToArray
 
-    ''' <summary>Builder.cup, and from the division manager "Double" (Bracket, 6 teams, double elimination, no time).</summary>
-    Private Shared Function cup() As Division
+    ''' <summary>Builder.cup, then "Double" from the division manager (Bracket, 6 teams, double elimination, no time).</summary>
+    Private Shared Function doubleCup() As Division
         Builder.cup()
         Dim lDouble As Action(Of Form) = Builder.wizard("Double", "BracketRadioBt", 6, "NoneRB")
         Builder.newDivision(Sub(f)
                                 If TypeOf f Is BracketSetup Then CType(f, BracketSetup).DoubleEliminationRB.Checked = True
                                 lDouble(f)
                             End Sub)
-        Return [Global].ivTournament.getDivisions()(0)
+        Return [Global].ivTournament.getDivisions()(2)
     End Function
 
     ''' <summary>Closes the controller, which would otherwise break the runner's finalization.</summary>
@@ -93,7 +95,7 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub SubmitRecordsTheScoresAndResult()
-        cup()
+        Builder.cup()
         Dim tc As TournamentController = controller()
         play(tc, "Team 1", 8, "Team 8", 0)
         Dim lRow As ListViewItem = tc.PoolGamesList.Items.Cast(Of ListViewItem).Single(Function(r) r.Text = "1")
@@ -104,7 +106,7 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub PoolsRankByPointsThenHeadToHeadAndFillTheBracketWhenFinished()
-        Dim lDiv As Division = cup()
+        Dim lDiv As Division = Builder.cup().getDivisions()(0)
         Dim tc As TournamentController = controller()
         play(tc, Pool1.Take(20).ToArray)
         Assert.Equal("- v -", teams(node(lDiv, 13)))
@@ -119,23 +121,26 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub BracketWinnersAreCarriedToTheFinalAndDrawn()
-        Dim lDiv As Division = cup()
+        Dim lDiv As Division = Builder.cup().getDivisions()(0)
         Dim tc As TournamentController = controller()
-        play(tc, Pool1.Concat(Pool2).Concat({"Team 6", 1, "Team 2", 3, "Team 3", 2, "Team 1", 1}).ToArray)
+        play(tc, All.Take(All.Length - 4).ToArray)
         Assert.Equal("Team 2 v Team 3", teams(node(lDiv, 15)))
         ' Round 3 is chosen in the list while a pool round is shown.
         tc.RoundList.SelectedIndex = 0
         tc.RoundList.SelectedIndex = 2
         Assert.Equal("Game 15", tc.GameList.Text)
-        play(tc, "Team 2", 0, "Team 3", 4)
+        play(tc, All.Skip(All.Length - 4).ToArray)
         Assert.True(node(lDiv, 15).isBottomWinner)
         Assert.True(tc.BracketDisplayPanel.Visible)
-        Assert.Equal(BracketImageFactory.drawBracket(lDiv).Size, tc.BracketImage.Image.Size)
+        Assert.Equal(New Size(482, 416), tc.BracketImage.Image.Size)
+        tc.ZoomUpDown.Value = 50
+        tc.ZoomButton.PerformClick()
+        Assert.Equal(New Size(241, 208), tc.BracketImage.Image.Size)
     End Sub
+
     <Fact>
     Public Sub DoubleEliminationMovesLosersDownAndByesOnByThemselves()
-        cup()
-        Dim lDiv As Division = [Global].ivTournament.getDivisions()(2)
+        Dim lDiv As Division = doubleCup()
         Dim tc As TournamentController = controller()
         tc.DivisionList.SelectedIndex = 2
         Dim lLevel = Function(r As Short, l As Short) lDiv.getBracket.getNodes(r, l).Cast(Of BracketNode).Select(AddressOf teams).ToArray
@@ -165,7 +170,7 @@ Public Class ControllerTests
                                End Sub)
             Builder.divisionManager().BracketViewButton.PerformClick()
         End Using
-        Assert.Equal("12 True " & BracketImageFactory.drawBracket([Global].ivTournament.getDivisions()(0)).Width, lShown)
+        Assert.Equal("12 True 482", lShown)
     End Sub
 
     ''' <summary>A step that clicks Save in the save-file dialog.</summary>
@@ -176,8 +181,8 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub ImageExportWritesTheBracketPicture()
-        Dim lDiv As Division = cup()
-        play(controller(), Pool1.Concat(Pool2).Concat({"Team 6", 1, "Team 2", 3, "Team 3", 2, "Team 1", 1, "Team 2", 0, "Team 3", 4}).ToArray)
+        Builder.cup()
+        play(controller(), All)
         Dim lFile As String = tempFile("bracket.png")
         Dim lExport As New ExportImage
         Using New DialogScript(Sub(f)
@@ -196,8 +201,8 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub HtmlExportWritesTheBracketPoolGamesAndRankings()
-        Dim lDiv As Division = cup()
-        play(controller(), Pool1.Concat(Pool2).Concat({"Team 6", 1, "Team 2", 3, "Team 3", 2, "Team 1", 1, "Team 2", 0, "Team 3", 4}).ToArray)
+        Builder.cup()
+        play(controller(), All)
         Dim lDir As String = Path.GetDirectoryName(tempFile("x"))
         For Each lKind In {"BracketRadioButton", "PoolRadioButton", "PoolRankRadioButton"}
             Dim lExport As New ExportHTML
@@ -239,9 +244,10 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub PrintBracketFitsOnePageOrTilesItAtItsScale()
-        Dim lPrint As New PagePrinter(cup()) With {.isSinglePage = True}
+        Dim lPrint As New PagePrinter(Builder.cup().getDivisions()(0)) With {.isSinglePage = True}
         lPrint.printAll()
         Assert.Single(lPrint.Pages)
+        ' The 482 x 416 picture shrunk into the 300 x 400 margins: game 13's line near x = 50 + 103.
         Assert.InRange(Enumerable.Range(148, 10).Min(Function(x) lPrint.Pages(0).GetPixel(x, 165).R), 0, 127)
         lPrint = New PagePrinter([Global].ivTournament.getDivisions()(0)) With {.printScale = 100}
         lPrint.printAll()
@@ -269,7 +275,7 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub TieBreakerDecidesWhenPointsAndHeadToHeadAreLevel()
-        Dim lDiv As Division = cup()
+        Dim lDiv As Division = Builder.cup().getDivisions()(0)
         ' Team 1 and Team 6 tie each other and have 7 points each; Team 1 scored 10 and allowed 6,
         ' Team 6 scored 3 and allowed 1.
         Dim lTied As Object() = {"Team 1", 5, "Team 8", 3, "Team 6", 1, "Team 1", 1, "Team 1", 4, "Team 4", 2,
@@ -286,7 +292,7 @@ Public Class ControllerTests
 
     <Fact>
     Public Sub PointsForWinLossAndTieComeFromThePoolSettings()
-        Dim lDiv As Division = cup()
+        Dim lDiv As Division = Builder.cup().getDivisions()(0)
         Assert.Equal("Team 3, Team 2, Team 7, Team 5", ranks(lDiv, 2, Pool2))
         ' With a tie worth a win, Team 2 (1-0-2) draws level with Team 3 (2-0-1) and scored more.
         lDiv.getPoolManager.getPoolSettings.PointsForTie = 3
