@@ -167,6 +167,9 @@ Partial Public Class FieldSetup
                 If lvIndex > 0 Then
                     FieldNameDataGrid.CurrentRowIndex = lvIndex - 1
                 End If
+                ' A row picked by its header stays selected in Mono's grid, which then fails on the
+                ' next click once the row is gone.
+                FieldNameDataGrid.UnSelect(lvIndex)
                 ivTournament.getFieldCollection.RemoveAt(lvIndex)
                 ' If the last area was removed, the refresh creates a new default one, so the grid
                 ' never ends up empty.
