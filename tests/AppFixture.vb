@@ -4,7 +4,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Starts the program the way ApplicationController.Main does, without the message loop, and
-''' gives each test a clean state. Modal message boxes are answered by the AutoAnswer helper.
+''' gives each test a clean state. Modal dialogs are answered by DialogScript.
 ''' </summary>
 Public Module AppFixture
     Public Function startProgram() As ApplicationController
