@@ -4,11 +4,11 @@ Imports System.IO
 
 ''' <summary>
 ''' Starts the program the way ApplicationController.Main does, without the message loop, and
-''' gives each test a clean state. Modal message boxes are answered by the AutoAnswer helper.
+''' gives each test a clean state. Modal dialogs are answered by DialogScript.
 ''' </summary>
 Public Module AppFixture
     Public Function startProgram() As ApplicationController
-        If [Global].AppController Is Nothing Then
+        If [Global].AppController Is Nothing OrElse [Global].AppController.getMom().IsDisposed Then
             [Global].AppController = New ApplicationController
             [Global].AppController.setMom(New MotherMDI())
             [Global].AppController.getMom().Show()
