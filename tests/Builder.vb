@@ -138,6 +138,14 @@ Public Module Builder
         Next
     End Sub
 
+    ''' <summary>In the tournament controller, enters the shown game's scores and the result they give, then Submit.</summary>
+    Public Sub submit(ByVal pTC As TournamentController, ByVal pHome As Integer, ByVal pAway As Integer)
+        pTC.HomeScoreBox.Value = pHome
+        pTC.AwayScoreBox.Value = pAway
+        CType(If(pHome > pAway, pTC.HomeWin_RB, If(pHome < pAway, pTC.AwayWin_RB, pTC.Tie_RB)), RadioButton).Checked = True
+        pTC.SubmitButton.PerformClick()
+    End Sub
+
     ''' <summary>Clicks Start on the summary page and waits until placement has ended.</summary>
     Public Sub place(ByVal s As PlacementSummery)
         s.StartButton.PerformClick()

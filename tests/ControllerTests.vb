@@ -63,16 +63,7 @@ Public Class ControllerTests
             Dim lAway As Integer = If(lHome = i + 1, i + 3, i + 1)
             tc.RoundList.SelectedIndex = lRound - 1
             tc.GameList.SelectedIndex = tc.GameList.Items.IndexOf("Game " & lGame.getID)
-            tc.HomeScoreBox.Value = pResults(lHome)
-            tc.AwayScoreBox.Value = pResults(lAway)
-            If pResults(lHome) > pResults(lAway) Then
-                tc.HomeWin_RB.Checked = True
-            ElseIf pResults(lHome) < pResults(lAway) Then
-                tc.AwayWin_RB.Checked = True
-            Else
-                tc.Tie_RB.Checked = True
-            End If
-            tc.SubmitButton.PerformClick()
+            Builder.submit(tc, pResults(lHome), pResults(lAway))
         Next
     End Sub
 

@@ -27,10 +27,7 @@ Public Class ReportTests
             c.DivisionList.SelectedIndex = r(0)
             c.RoundList.SelectedIndex = r(1) - 1
             c.GameList.SelectedIndex = c.GameList.Items.IndexOf("Game " & r(2))
-            c.HomeScoreBox.Value = r(3)
-            c.AwayScoreBox.Value = r(4)
-            CType(If(r(3) > r(4), c.HomeWin_RB, If(r(3) < r(4), c.AwayWin_RB, c.Tie_RB)), RadioButton).Checked = True
-            c.SubmitButton.PerformClick()
+            Builder.submit(c, r(3), r(4))
         Next
     End Sub
 

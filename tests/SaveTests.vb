@@ -10,17 +10,17 @@ Public Class SaveTests
         Dim lTC As TournamentController = lMom.MdiChildren.OfType(Of TournamentController)().Single()
         ' Pool play: every game of both pools, one of them tied, so the pools fill the bracket.
         For lGame As Integer = 0 To lTC.GameList.Items.Count - 1
-            enter(lTC, lGame, 3, If(lGame = 1, 3, lGame Mod 3), If(lGame = 1, lTC.Tie_RB, lTC.HomeWin_RB))
+            enter(lTC, lGame, 3, If(lGame = 1, 3, lGame Mod 3))
         Next
         lTC.DivisionList.SelectedIndex = 1
-        enter(lTC, 0, 0, 2, lTC.AwayWin_RB)
+        enter(lTC, 0, 0, 2)
         Using New DialogScript(saveAsDialog(lFile), DialogScript.answer(DialogResult.No))
             lMom.menuItem_SaveAs.PerformClick()
         End Using
         Assert.False(lCup.isDirty())
         lTC.DivisionList.SelectedIndex = 0
         lTC.RoundList.SelectedIndex = 1
-        enter(lTC, 0, 5, 4, lTC.HomeWin_RB)
+        enter(lTC, 0, 5, 4)
         Assert.True(lCup.isDirty())
         Using New DialogScript(DialogScript.answer(DialogResult.No))
             lMom.menuItem_Save.PerformClick()
@@ -86,12 +86,9 @@ Public Class SaveTests
     End Sub
 
     ''' <summary>Enters a result for the pIndex-th game of the controller's game list and submits it.</summary>
-    Private Sub enter(ByVal pTC As TournamentController, ByVal pIndex As Integer, ByVal pHome As Integer, ByVal pAway As Integer, ByVal pResult As RadioButton)
+    Private Sub enter(ByVal pTC As TournamentController, ByVal pIndex As Integer, ByVal pHome As Integer, ByVal pAway As Integer)
         pTC.GameList.SelectedIndex = pIndex
-        pTC.HomeScoreBox.Value = pHome
-        pTC.AwayScoreBox.Value = pAway
-        pResult.Checked = True
-        pTC.SubmitButton.PerformClick()
+        Builder.submit(pTC, pHome, pAway)
     End Sub
 
     ''' <summary>The text of a message box (Mono's MessageBoxForm draws it itself), which is then answered No.</summary>
