@@ -603,8 +603,9 @@ Partial Public Class ApplicationController
     End Sub
 
     ''' <summary>
-    ''' MDI children are closed first, then owned forms, which include every dialog added with
-    ''' AddOwnedForm.
+    ''' MDI children are closed first, then the owned forms that are not MDI children, which
+    ''' include every dialog added with AddOwnedForm. A child whose Closing cancels its close
+    ''' (the division manager during a mode shift) stays open.
     ''' </summary>
     Private Sub closeMDIForms()
         Dim Child As Form
@@ -615,7 +616,7 @@ Partial Public Class ApplicationController
                 Child.Close()
             Next
             For Each Child In ivMother.OwnedForms
-                Child.Close()
+                If Not Child.IsMdiChild Then Child.Close()
             Next
         Catch ex As Exception
             'doNothing

@@ -86,9 +86,9 @@ Friend Module TournamentFactory
 
 		' Make a backup copy of the tournament db before we save
 		If UtilityFunctions.doesFileExist(pFile, False) Then
-			' The backup name keeps everything before the first dot and adds .bak; for example
+			' The backup is the file's own name with .bak in its folder; for example
 			' C:\Events\spring.mdb gives C:\Events\spring.bak.
-			lBackupFile = pFile.Split(CType(".", Char))(0) & ".bak"
+			lBackupFile = Path.ChangeExtension(pFile, ".bak")
 			File.Copy(pFile, lBackupFile, True)
 		End If
 

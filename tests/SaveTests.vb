@@ -39,6 +39,22 @@ Public Class SaveTests
         [Global].AppController.unloadTournament(False)
     End Sub
 
+    ''' <summary>The backup is the file's own name with .bak, beside it, though its folder's name holds a dot.</summary>
+    <Fact>
+    Public Sub SaveOverItKeepsTheEarlierSaveBesideItAsItsBackup()
+        Builder.newTournament("Cup")
+        Dim lDir As String = Path.Combine(Path.GetDirectoryName(tempFile("x")), "v1.2")
+        Directory.CreateDirectory(lDir)
+        [Global].ivTournament.setSavedFilePath(Path.Combine(lDir, "cup.trn"))
+        Using New DialogScript(DialogScript.answer(DialogResult.No), DialogScript.answer(DialogResult.No))
+            Assert.True([Global].AppController.saveTournament(False))
+            Dim lFirst As Byte() = File.ReadAllBytes(Path.Combine(lDir, "cup.trn"))
+            Assert.True([Global].AppController.saveTournament(False))
+            Assert.Equal(lFirst, File.ReadAllBytes(Path.Combine(lDir, "cup.bak")))
+        End Using
+        Assert.Equal({lDir}, Directory.GetFileSystemEntries(Path.GetDirectoryName(lDir)))
+    End Sub
+
     <Fact>
     Public Sub AFailedSaveRestoresTheFileFromItsBackupAndKeepsTheChangesUnsaved()
         Builder.newTournament("Cup")

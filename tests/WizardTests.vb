@@ -152,6 +152,29 @@ Public Class WizardTests
         Assert.Equal("Available Playing Areas...", lManager.SettingsButton.Text)
     End Sub
 
+    ''' <summary>
+    ''' Go To Tournament Controller with a division left unfinished (its wizard cancelled on the first
+    ''' page) shows the program's message, and the manager stays open for Edit Settings.
+    ''' </summary>
+    <Fact>
+    Public Sub NotReadyDivisionKeepsTheManagerOpenForItsSettings()
+        Builder.newTournament("Cup")
+        Builder.newDivision(DialogScript.click("BackButton"))
+        Dim lManager As DivisionManager = Builder.divisionManager()
+        Dim lMessages As New List(Of String)
+        Using New DialogScript(Sub(m) lMessages.Add(messageOf(m)))
+            lManager.DoneButton.PerformClick()
+        End Using
+        Assert.StartsWith("Unable to render your game schedules. The following divisions are not ready:", lMessages.Single())
+        Assert.Same(lManager, Builder.divisionManager())
+        Assert.False(lManager.IsDisposed)
+        lManager.DivisionList.Items(0).Selected = True
+        Using New DialogScript(Enumerable.Repeat(Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB"), 20).ToArray())
+            lManager.EditButton.PerformClick()
+        End Using
+        Assert.Equal("Open", lManager.DivisionList.Items.Cast(Of ListViewItem).Single().SubItems(1).Text)
+    End Sub
+
     <Fact>
     Public Sub ImportedLeagueDivisionsAppearInTheManager()
         Builder.newTournament("Cup")
