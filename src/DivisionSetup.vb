@@ -60,11 +60,11 @@ Public Class DivisionSetup
 			' nothing to clear.
 			If (vTeams Is Nothing) Then
 				vTeams = New TeamCollection(ivDivision)
-				vTeams.addNewTeams(Convert.ToInt16(TeamCntUpDown.Value))
+				vTeams.addNewTeams(Convert.ToInt16(UtilityFunctions.getTypedValue(TeamCntUpDown)))
 				ivDivision.setTeamCollection(vTeams)
 			Else
 				'--- only resize to Hydra if teams are added ---
-				If vTeams.resizeTo(Convert.ToInt16(TeamCntUpDown.Value)) And Not vResizeToHydra Then
+				If vTeams.resizeTo(Convert.ToInt16(UtilityFunctions.getTypedValue(TeamCntUpDown))) And Not vResizeToHydra Then
 					' Reached only when resizeTo returns True and no clearing is scheduled
 					' yet. A bracket survives only if its size still equals what
 					' BracketFactory gives for the new count.

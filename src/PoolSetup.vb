@@ -136,9 +136,9 @@ Public Class PoolSetup
             ivPoolSettings.setSeedType(SEED_TYPE.RANDOM)
         End If
 
-        ivPoolSettings.PointsForWin = WinPointsUpDown.Value
-        ivPoolSettings.PointsForLoss = LossPointsUpDown.Value
-        ivPoolSettings.PointsForTie = TiePointsUpDown.Value
+        ivPoolSettings.PointsForWin = UtilityFunctions.getTypedValue(WinPointsUpDown)
+        ivPoolSettings.PointsForLoss = UtilityFunctions.getTypedValue(LossPointsUpDown)
+        ivPoolSettings.PointsForTie = UtilityFunctions.getTypedValue(TiePointsUpDown)
 
         If ivDivision.getPoolManager IsNot Nothing Then
             Dim ivTeamCount As Short

@@ -436,8 +436,8 @@ Public Class TournamentController
          lGame.setGameState(GAME_STATE.UNPLAYED)
       End If
       'set Home Score, Away Score
-      lGame.setHomeScore(CShort(Me.HomeScoreBox.Value))
-      lGame.setAwayScore(CShort(Me.AwayScoreBox.Value))
+      lGame.setHomeScore(CShort(UtilityFunctions.getTypedValue(Me.HomeScoreBox)))
+      lGame.setAwayScore(CShort(UtilityFunctions.getTypedValue(Me.AwayScoreBox)))
       'check to see if the game has a node in the bracket
       ' if game has not bracket node, we don't have to do anything
       If Me.ivCurrDiv.hasBracket Then
@@ -553,7 +553,7 @@ Public Class TournamentController
             Me.HomeWin_RB.Checked = True
          Case GAME_STATE.TIE
             Me.Tie_RB.Checked = True
-         Case GAME_STATE.UNPLAYED
+         Case GAME_STATE.UNPLAYED, GAME_STATE.NO_GAME
             Me.Unplayed_RB.Checked = True
             'disable results portion if game cannot be played b/c one or
             'more of the participants is yet unknown

@@ -884,6 +884,16 @@ ByVal ValueName As String) As String
     End Function
 
     ''' <summary>
+    ''' The number in the box, read from its Text as ZoomButton_Click reads the zoom box, so a typed
+    ''' entry that has not yet been committed is used; it is held to the box's Minimum and Maximum.
+    ''' A text that is no number gives the box's Value, which the box itself keeps in that case.
+    ''' </summary>
+    Public Function getTypedValue(ByVal pBox As NumericUpDown) As Decimal
+        If Not IsNumeric(pBox.Text) Then Return pBox.Value
+        Return Math.Min(Math.Max(CDec(pBox.Text), pBox.Minimum), pBox.Maximum)
+    End Function
+
+    ''' <summary>
     ''' Checks whether a new field opening may be added. It has no declared return type, so it
     ''' returns an Object holding a Boolean. The opening is rejected if it holds no time slots, if
     ''' it overlaps an existing opening on the same field (unless the field is the undefined

@@ -66,7 +66,7 @@ Public Module Builder
                        Dim d As DivisionSetup = f
                        d.DivNameTextBox.Text = pName
                        CType(d.Controls.Find(pFormat, True)(0), RadioButton).Checked = True
-                       d.TeamCntUpDown.Value = pTeams
+                       d.TeamCntUpDown.Text = CStr(pTeams)
                    ElseIf TypeOf f Is PoolSetup Then
                        Dim p As PoolSetup = f
                        p.NumPoolComboBox.SelectedIndex = 1
@@ -138,10 +138,10 @@ Public Module Builder
         Next
     End Sub
 
-    ''' <summary>In the tournament controller, enters the shown game's scores and the result they give, then Submit.</summary>
+    ''' <summary>In the tournament controller, types the shown game's scores, picks the result they give, then Submit.</summary>
     Public Sub submit(ByVal pTC As TournamentController, ByVal pHome As Integer, ByVal pAway As Integer)
-        pTC.HomeScoreBox.Value = pHome
-        pTC.AwayScoreBox.Value = pAway
+        pTC.HomeScoreBox.Text = CStr(pHome)
+        pTC.AwayScoreBox.Text = CStr(pAway)
         CType(If(pHome > pAway, pTC.HomeWin_RB, If(pHome < pAway, pTC.AwayWin_RB, pTC.Tie_RB)), RadioButton).Checked = True
         pTC.SubmitButton.PerformClick()
     End Sub

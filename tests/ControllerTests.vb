@@ -95,6 +95,43 @@ Public Class ControllerTests
         Assert.True([Global].ivTournament.isDirty)
     End Sub
 
+    ''' <summary>
+    ''' Numbers typed into the boxes count when the button is clicked: the team count on the first
+    ''' page, the points on the pool page (a win typed as 12 is held to the box's 9), the scores.
+    ''' </summary>
+    <Fact>
+    Public Sub TypedNumbersCountWhenTheButtonIsClicked()
+        Builder.newTournament("Cup")
+        Dim lPage As Action(Of Form) = Builder.wizard("Typed", "PoolOnlyRB", 6, "NoneRB")
+        Dim lDiv As Division = Builder.newDivision(Sub(f)
+                                                       If TypeOf f Is PoolSetup Then
+                                                           Dim p As PoolSetup = f
+                                                           p.WinPointsUpDown.Text = "12"
+                                                           p.LossPointsUpDown.Text = "1"
+                                                       End If
+                                                       lPage(f)
+                                                   End Sub)
+        Assert.Equal(6, lDiv.getTeamCollection.Count)
+        Dim tc As TournamentController = controller()
+        Builder.submit(tc, 3, 1)
+        Dim lRow As ListViewItem = tc.PoolGamesList.Items.Cast(Of ListViewItem).Single(Function(r) r.Text = "1")
+        Assert.Equal("3 - 1", lRow.SubItems(7).Text)
+        Dim lPoints = Function(t As String) tc.PoolRankList.Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(2).Text = t).SubItems(4).Text
+        Assert.Equal({"9", "1"}, {lPoints(lRow.SubItems(5).Text), lPoints(lRow.SubItems(6).Text)})
+    End Sub
+
+    ''' <summary>The final before its semi-finals: no result can be given to "[Winner of #13]".</summary>
+    <Fact>
+    Public Sub AGameWhoseTeamsAreNotKnownIsLocked()
+        Builder.cup()
+        Dim tc As TournamentController = controller()
+        play(tc, Pool1.Concat(Pool2).ToArray)
+        tc.RoundList.SelectedIndex = 2
+        Assert.Equal("Game 15", tc.GameList.Text)
+        Assert.True(tc.Unplayed_RB.Checked)
+        Assert.False(tc.HomeWin_RB.Enabled Or tc.AwayWin_RB.Enabled Or tc.HomeScoreBox.Enabled Or tc.AwayScoreBox.Enabled)
+    End Sub
+
     <Fact>
     Public Sub PoolsRankByPointsThenHeadToHeadAndFillTheBracketWhenFinished()
         Dim lDiv As Division = Builder.cup().getDivisions()(0)
