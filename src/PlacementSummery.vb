@@ -73,8 +73,10 @@ Public Class PlacementSummery
     '   is called by the function that starts the ivPlacementThread function.
     Public Sub updateInterface()
         ' The engine's thread calls this; the form is updated on its own thread (Mono fails otherwise).
+        ' Accept can close the page once every game is placed while the engine ends its last phase;
+        ' a closed page has nothing left to show.
         If InvokeRequired Then
-            Invoke(New MethodInvoker(AddressOf updateInterface))
+            If IsHandleCreated Then Invoke(New MethodInvoker(AddressOf updateInterface))
             Return
         End If
         ' This variable holds the placed count here and is reused for the unplaced count in the
