@@ -885,12 +885,13 @@ ByVal ValueName As String) As String
 
     ''' <summary>
     ''' The number in the box, read from its Text as ZoomButton_Click reads the zoom box, so a typed
-    ''' entry that has not yet been committed is used; it is held to the box's Minimum and Maximum.
-    ''' A text that is no number gives the box's Value, which the box itself keeps in that case.
+    ''' entry that has not yet been committed is used. It is committed to Value, held to the box's
+    ''' Minimum and Maximum, as the box does when focus leaves it; a text that is no number leaves
+    ''' Value as it is.
     ''' </summary>
     Public Function getTypedValue(ByVal pBox As NumericUpDown) As Decimal
-        If Not IsNumeric(pBox.Text) Then Return pBox.Value
-        Return Math.Min(Math.Max(CDec(pBox.Text), pBox.Minimum), pBox.Maximum)
+        If IsNumeric(pBox.Text) Then pBox.Value = Math.Min(Math.Max(CDec(pBox.Text), pBox.Minimum), pBox.Maximum)
+        Return pBox.Value
     End Function
 
     ''' <summary>

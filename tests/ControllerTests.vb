@@ -118,6 +118,9 @@ Public Class ControllerTests
         Assert.Equal("3 - 1", lRow.SubItems(7).Text)
         Dim lPoints = Function(t As String) tc.PoolRankList.Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(2).Text = t).SubItems(4).Text
         Assert.Equal({"9", "1"}, {lPoints(lRow.SubItems(5).Text), lPoints(lRow.SubItems(6).Text)})
+        ' The next game shows its own scores, not the ones typed for this one.
+        tc.GameList.SelectedIndex = 1
+        Assert.Equal({"0", "0"}, {tc.HomeScoreBox.Text, tc.AwayScoreBox.Text})
     End Sub
 
     ''' <summary>The final before its semi-finals: no result can be given to "[Winner of #13]".</summary>
