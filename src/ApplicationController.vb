@@ -295,7 +295,7 @@ Partial Public Class ApplicationController
         Dim TC As TournamentController = New TournamentController
 
         [Global].ivApplicationMode = APPLICATION_MODE.TOURNAMENT_CONTROLLER
-        ' Owned by the main window, so closeMDIForms closes it along with the other owned forms.
+        ' Owned by the main window and its MDI child; closeMDIForms closes it with the other MDI children.
         ivMother.AddOwnedForm(TC)
         makeMDIChild(TC)
         TC.Show()
