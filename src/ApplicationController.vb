@@ -36,9 +36,9 @@ Partial Public Class ApplicationController
         'Find if a command line Argument included a tournamentFile
         For Each cmd As String In Environment.GetCommandLineArgs()
             ' GetCommandLineArgs also yields the program path itself. Only the last three
-            ' characters are compared after upper-casing: for "cup.trn", of length 7, Mid starts
-            ' at 5 and gives "trn". When several arguments match, the last one wins.
-            If UCase(Mid(cmd, cmd.Length - 2)).Equals("TRN") Then
+            ' characters are compared after upper-casing: for "cup.trn", of length 7, Right
+            ' gives "trn". When several arguments match, the last one wins.
+            If UCase(Right(cmd, 3)).Equals("TRN") Then
                 MyFileName = cmd
             End If
         Next
