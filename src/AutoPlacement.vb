@@ -47,6 +47,7 @@ Module LUSA_Importer
         Dim lFreeFile As Short = FreeFile()
         Dim lInputString As String
         FileOpen(lFreeFile, pLUSAFile, OpenMode.Input)
+        Try
 
         'First, find where the division records are (in most LUSA files, thre should be only one - division zero)
         Input(lFreeFile, lInputString)
@@ -146,11 +147,11 @@ Module LUSA_Importer
                                 End If
                             Loop Until lFinishedWithConference = True
                             lConfNum = lConfNum + 1
-                        End If
 
-                        ' The key is the conference's 1-based ordinal as a string, which is what
-                        ' the merge loop looks up to visit conferences in file order.
-                        lConferences.Add(lConference, CStr(lConfNum) & "")
+                            ' The key is the conference's 1-based ordinal as a string, which is what
+                            ' the merge loop looks up to visit conferences in file order.
+                            lConferences.Add(lConference, CStr(lConfNum) & "")
+                        End If
                     End If
                 Loop Until lDone = True
 
@@ -174,7 +175,9 @@ Module LUSA_Importer
         'Finally, the last line shows the level of competition in each division... (it is stored internally as a string)
         '  We don't need to use this.
 
-        FileClose(lFreeFile)
+        Finally
+            FileClose(lFreeFile)
+        End Try
     End Sub
 End Module
 ''' <summary>
@@ -194,7 +197,7 @@ Module CommonPlacementFunctions
     ''' <summary>
     ''' Only pool rounds are checked; for every division team, its scheduled games across all rounds
     ''' of its pool are gathered, and the team gets one message box if any of them shares a day with
-    ''' more other games than the division's pool-play daily maximum. Returns True if any team was
+    ''' enough other games to exceed the division's pool-play daily maximum. Returns True if any team was
     ''' flagged.
     ''' </summary>
     Public Function checkForMaxPoolGamesViolation(ByVal pGames As RoundGames) As Boolean
@@ -228,8 +231,8 @@ Module CommonPlacementFunctions
 
                 For Each lGame In lCol
                     ' The count excludes the game itself, so it is compared as "other games on the
-                    ' same day": with a limit of 2, a team with four games on one day gives each
-                    ' game a count of 3 and is flagged.
+                    ' same day": with a limit of 2, a team with three games on one day gives each
+                    ' game a count of 2 and is flagged.
                     lNumGamesOnSameDay = 0
                     For Each lGame2 In lCol
                         If lGame.getID() <> lGame2.getID() Then
@@ -238,7 +241,7 @@ Module CommonPlacementFunctions
                             End If
                         End If
                     Next
-                    If lNumGamesOnSameDay > pGames.getDivision().getPlacementConstraints.getPoolPlayMaxGamesPerDay() Then
+                    If lNumGamesOnSameDay >= pGames.getDivision().getPlacementConstraints.getPoolPlayMaxGamesPerDay() Then
                         lViolatesMaxPoolGamesPerDay = True
                         lHitViolation = True
                     End If
@@ -443,6 +446,8 @@ Module CommonPlacementFunctions
                             ' Rescheduling failed, so the candidate goes back to its own slot.
                             lGame.setTimeSlot(lTimeSlot)
                         End If
+                    Else
+                        lGame.setTimeSlot(lTimeSlot)
                     End If
                 End If
                 lItr = lItr + 1
