@@ -445,6 +445,7 @@ Public Class BracketImageFactory
 
         Next
 
+        graphics.Dispose()
     End Sub
     ''' <summary>
     ''' Recursively draws a winners-side game leftward from its output point (pX, pY). It draws the
@@ -703,5 +704,6 @@ Public Class BracketImageFactory
 
         f.Dispose()
         sb.Dispose()
+        format.Dispose()
     End Sub
 End Class
