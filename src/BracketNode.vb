@@ -584,6 +584,7 @@ Public Class BracketNode
         oc.CommandText = "SELECT * FROM BRACKET_NODES WHERE SeqID = " & getSequenceId() & " AND DivisionID = " & pDivision.getID
         Dim odr As OleDbDataReader = oc.ExecuteReader
 
+        Try
         If odr.Read Then
             setRound(odr.Item("Round"))
             setGame(GameFactory.getGame(odr.Item("GameID")))
@@ -607,9 +608,10 @@ Public Class BracketNode
         Else
             Throw New Exception("Can't load " & pDivision.Name & ": Corrupt bracket node structure.")
         End If
-
-        odr.Close()
-        oc.Dispose()
+        Finally
+            odr.Close()
+            oc.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
