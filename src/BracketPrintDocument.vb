@@ -46,6 +46,7 @@ Public Class BracketPrintDocument
         Dim bracketImage As Bitmap
         Dim bracketWidth, bracketHeight As Int32
         bracketImage = BracketImageFactory.drawBracket(ivDivision)
+        Dim fullImage As Bitmap = bracketImage
 
         If (ivSinglePage) Then
             ' Just shrink to fit.
@@ -76,6 +77,7 @@ Public Class BracketPrintDocument
                                                           CType(bracketHeight, Int16)), Bitmap)
         End If
 
+        fullImage.Dispose()
         Return bracketImage
     End Function
 
@@ -94,6 +96,7 @@ Public Class BracketPrintDocument
         Dim rectDestination As New Rectangle(0, 0, pNewWidth, pNewHeight)
         g.DrawImage(pImage, rectDestination, 0, 0, pImage.Width, _
                                          pImage.Height, GraphicsUnit.Pixel)
+        g.Dispose()
         Return bitmap
     End Function
 
