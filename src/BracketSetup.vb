@@ -100,13 +100,13 @@ Public Class BracketSetup
             Else
                 vRedoSeeding = False
                 ' Reseed when the seed type changed, or when the number of assigned teams differs
-                ' from the division's full team count, for example after teams were added or
-                ' removed.
+                ' from the number of teams entering the bracket, for example after teams were added
+                ' or removed.
                 If vSeedType <> ivDivision.getBracket().getSeedType() Then
                     vRedoSeeding = True
                 ElseIf ivDivision.getBracket().hasAssignedTeams() Then
                     Dim vAssignCnt As Short = ivDivision.getBracket().getAssignedTeamCnt()
-                    If vAssignCnt <> ivDivision.getTeamCollection().Count() Then
+                    If vAssignCnt <> vNumberOfTeamsForBracket Then
                         vRedoSeeding = True
                     End If
                 End If
