@@ -183,7 +183,9 @@ Public Class BracketViewer
 
         ' Redraws from the division with the factory's current font sizes, then applies the
         ' current zoom.
+        Dim lvOldCache As Image = ivImageCache
         ivImageCache = BracketImageFactory.drawBracket(ivCurrDiv)
+        If lvOldCache IsNot Nothing Then lvOldCache.Dispose()
 
         setScaledCachedImage()
 
@@ -209,13 +211,16 @@ Public Class BracketViewer
             ' Draws the whole source image into the scaled destination rectangle using bicubic
             ' interpolation.
             graph.DrawImage(ivImageCache, destRect, 0, 0, .Width, .Height, GraphicsUnit.Pixel)
+            graph.Dispose()
 
             ' The picture box takes the bitmap's size, so the auto-scrolling panel can scroll over
             ' the whole bracket.
             BracketImage.Width = bmp.Width
             BracketImage.Height = bmp.Height
 
+            Dim lvOldImage As Image = BracketImage.Image
             BracketImage.Image = bmp
+            If lvOldImage IsNot Nothing Then lvOldImage.Dispose()
         End With
     End Sub
 
