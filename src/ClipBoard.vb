@@ -84,7 +84,7 @@ Public Class ClipBoard
         ClipBoardList.Items.Clear()
 
         'Start with the undefined location
-        availSlots = ivTimeSlotLocator.getAvailableSlots(ivRound, ROUND_TYPE.POOL)
+        availSlots = ivTimeSlotLocator.getAvailableSlots(ivRound, ROUND_TYPE.UNDEFINED)
         ' Each row shows the field name, with the slot's time as a sub-item in the general short
         ' date and time format; it is tagged as coming from the clipboard and carries its TimeSlot
         ' so drop targets can use it.
