@@ -251,6 +251,7 @@ Public Class Division
   Public Sub persist(ByVal pOleConnection As OleDb.OleDbConnection)
 
     Dim lOleCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand
+    Try
     lOleCommand.Connection = pOleConnection
 
     'Insert the division record into the tournament
@@ -276,7 +277,9 @@ Public Class Division
     If Me.getPlacementConstraints IsNot Nothing Then
       Me.getPlacementConstraints.persist(pOleConnection)
     End If
-    lOleCommand.Dispose()
+    Finally
+      lOleCommand.Dispose()
+    End Try
   End Sub
 
 
