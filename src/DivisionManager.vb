@@ -265,6 +265,7 @@ Public Class DivisionManager
                 lBracketViewer.ShowDialog()
             End If
         End If
+        lBracketViewer.Dispose()
     End Sub
 
     ''' <summary>
