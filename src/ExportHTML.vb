@@ -111,9 +111,8 @@ Public Class ExportHTML
     End Sub
 
     ''' <summary>
-    ''' Enables only the export types the selected division supports. The bracket option is also
-    ''' unchecked when disabled, so ExportButton_Click never acts on a bracket choice that no longer
-    ''' applies.
+    ''' Enables only the export types the selected division supports. An option is also unchecked
+    ''' when disabled, so ExportButton_Click never acts on a choice that no longer applies.
     ''' </summary>
     Private Sub DivList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DivList.SelectedIndexChanged
         Dim div As Division
@@ -132,6 +131,8 @@ Public Class ExportHTML
             PoolRadioButton.Enabled = True
             PoolRankRadioButton.Enabled = True
         Else
+            PoolRadioButton.Checked = False
+            PoolRankRadioButton.Checked = False
             PoolRadioButton.Enabled = False
             PoolRankRadioButton.Enabled = False
         End If
