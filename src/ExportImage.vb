@@ -51,6 +51,7 @@ Public Class ExportImage
             ' The form closes only after a save; a cancelled dialog keeps it open for another try.
             Me.Close()
         End If
+        bImage.Dispose()
 
     End Sub
 
