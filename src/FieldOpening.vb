@@ -284,8 +284,8 @@ Public Class FieldOpening
         If getID() = 0 Then setID(ivTournament.getFieldCollection().nextOpeningID())
 
         vCommand.CommandText = "INSERT INTO FIELD_OPENINGS (ID,OpenTime,CloseTime,SlotDate,DivisionID,Round,FieldID,RoundType)"
-        vCommand.CommandText &= " VALUES (" & CStr(getID()) & ",'" & Format("g", mvarOpenTime) & "','" & Format("g", CloseTime) _
-                                & "','" & Format("g", mvarSlotDate) & "'," & CStr(ivDivision.getID()) & "," & CStr(ivRound) _
+        vCommand.CommandText &= " VALUES (" & CStr(getID()) & ",'" & Format(mvarOpenTime, "g") & "','" & Format(CloseTime, "g") _
+                                & "','" & Format(mvarSlotDate, "g") & "'," & CStr(ivDivision.getID()) & "," & CStr(ivRound) _
                                 & "," & CStr(ivField.ID) & "," & CStr(ivRoundType) & ")"
         vCommand.ExecuteNonQuery()
 
