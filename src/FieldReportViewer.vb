@@ -130,7 +130,8 @@ Public Class FieldReportViewer
             Next
 
         Catch ex As Exception
-            'do nothing
+            ' Tell the user the report data could not be loaded.
+            MessageBox.Show("Unable to load report data: " & ex.Message)
         End Try
     End Sub
     Private Sub sortDataByGameTime(ByRef pDataArray As ArrayList)
@@ -209,6 +210,10 @@ Public Class FieldReportViewer
     ''' </summary>
     Private Sub CrystalReportViewer1_ReportRefresh(ByVal source As System.Object, ByVal e As CrystalDecisions.Windows.Forms.ViewerEventArgs) Handles CrystalReportViewer1.ReportRefresh
         loadDataset()
+        Dim shownReport As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        If Not shownReport Is Nothing AndAlso Not ivData Is Nothing Then
+            shownReport.SetDataSource(ivData)
+        End If
     End Sub
 
     Private Sub PrintButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
