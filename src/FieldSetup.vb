@@ -13,6 +13,7 @@ Partial Public Class FieldSetup
     End Sub
 
     Private ivFormResult As FormResult
+    Private ivLoadingList As Boolean
 
     ''' <summary>
     ''' Must be called before the form is shown: both navigation buttons write into the object
@@ -62,6 +63,7 @@ Partial Public Class FieldSetup
         DefaultFieldNames.Items.Add("Table")
 
         'Set the default selection
+        ivLoadingList = True
         If ivTournament.getFieldCollection.getFieldType.Trim = "" Then
             ' Because the list is a DropDownList, setting Text to a listed word selects it, which
             ' raises SelectedIndexChanged before the grid is first built.
@@ -69,6 +71,7 @@ Partial Public Class FieldSetup
         Else
             DefaultFieldNames.Text = ivTournament.getFieldCollection.getFieldType
         End If
+        ivLoadingList = False
 
         doFieldTableRefresh()
     End Sub
@@ -189,6 +192,8 @@ Partial Public Class FieldSetup
     ''' its name.
     ''' </summary>
     Private Sub DefaultFieldNames_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultFieldNames.SelectedIndexChanged
+        'Selecting the saved word while the list is filled leaves existing areas alone
+        If ivLoadingList Then Return
         'If its first time after initial screen
         If ivTournament.getFieldCollection.Count = 1 Then
             'and there is 1 field [the auto-created one]
