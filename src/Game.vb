@@ -120,7 +120,7 @@ Public Class Game
     ' The old slot's back reference is cleared only while it still points at this game's ID, so a
     ' slot already given to another game is left alone. The new slot is then pointed at this game,
     ' keeping the link in step both ways.
-    If ivTimeSlot IsNot Nothing AndAlso ivTimeSlot.getGame.getID = Me.getID Then
+    If ivTimeSlot IsNot Nothing AndAlso ivTimeSlot.getGame IsNot Nothing AndAlso ivTimeSlot.getGame.getID = Me.getID Then
       ivTimeSlot.setSelfGameRef(Nothing)
     End If
     ivTimeSlot = pTimeSlot
