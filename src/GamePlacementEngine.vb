@@ -35,9 +35,11 @@ Public Class GamePlacementEngine
                 ivDivision.setDirty(False)
                 If ivStats.getNumPlacedGames > 0 Then
                     Dim Result As MsgBoxResult = MsgBox("Some games in this division have already been assigned times." & vbCrLf & vbCrLf & "Would the games to retain those time assignments?", MsgBoxStyle.YesNo)
-                    CommonPlacementFunctions.unscheduleGames(ivDivision.GameGetter.getAllRoundGames)
-                    ivTournament.getFieldCollection.removeAllFieldTimeByDivision(ivDivision)
-                    MsgBox("All game times is this division have been released for you.")
+                    If Result = MsgBoxResult.No Then
+                        CommonPlacementFunctions.unscheduleGames(ivDivision.GameGetter.getAllRoundGames)
+                        ivTournament.getFieldCollection.removeAllFieldTimeByDivision(ivDivision)
+                        MsgBox("All game times is this division have been released for you.")
+                    End If
                 End If
 
             ElseIf ivDivision.getTimeAssignmentType = Division.BracketTimeType.AUTO_TIME Then
