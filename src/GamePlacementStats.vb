@@ -101,15 +101,16 @@ Public Class GamePlacementStats
             ' heading is written whenever the game ID differs from the previous result's, so a
             ' game's results share one heading only when they are adjacent.
             Dim lvCurGameId As Short = -1
-            Dim lvCurGameSectBeg As Short
+            Dim lvCurGameSectBeg As Integer
             For Each lvPlacementResult As PlacementResult In lvResultCollection
                 If lvCurGameId <> lvPlacementResult.getGame.getID Then
                     lvCurGameId = lvPlacementResult.getGame.getID
                     ' The round shown is taken from the rejected slot, not from the game.
                     lvErrorMessage = "Round " & lvPlacementResult.getTimeSlot.getRound & ", Game " & lvPlacementResult.getGame.getID
+                    Dim lvHeadingBeg As Integer = pTextBox.TextLength
                     pTextBox.AppendText(lvErrorMessage)
                     pTextBox.AppendText(" is unplaced because it can't use the following available times:")
-                    pTextBox.Select(pTextBox.Find(lvErrorMessage), lvErrorMessage.Length)
+                    pTextBox.Select(lvHeadingBeg, lvErrorMessage.Length)
                     pTextBox.SelectionFont = New Font("Microsoft Sans Serif", 9, FontStyle.Bold)
                     pTextBox.AppendText(vbCrLf)
                     ' Marks the start of this game's slot lines; every line up to the next heading
@@ -120,7 +121,7 @@ Public Class GamePlacementStats
                 Dim lvCurMsg As String
                 ' Position before the time text, kept so the time can be underlined once its line
                 ' is complete.
-                Dim lvBullet As Short = pTextBox.TextLength
+                Dim lvBullet As Integer = pTextBox.TextLength
                 Dim lvTimeString As String = Format(lvPlacementResult.getTimeSlot.getTime, "g") & " @ " & lvPlacementResult.getTimeSlot.getField.Name
                 pTextBox.AppendText(lvTimeString)
 
