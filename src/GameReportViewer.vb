@@ -56,7 +56,7 @@ Public Class GameReportViewer
         Dim lRow As DataRow
         Dim lObj As Object
         Dim ltemp As ArrayList = New ArrayList
-        ' An exception anywhere here ends the load without a message, and a dataset not yet
+        ' An exception anywhere here ends the load with a message, and a dataset not yet
         ' reassigned keeps its earlier contents.
         Try
             For Each lDivision In ivTournament.getDivisions
@@ -147,7 +147,7 @@ Public Class GameReportViewer
             For Each lData In lList
                 lRow = ivData.Tables("GamesTable").NewRow
                 lRow("PlayingArea") = lData.PlayingArea
-                lRow("GameTime") = lData.GameTime
+                lRow("GameTime") = IIf(lData.GameTime = Nothing, DBNull.Value, lData.GameTime)
                 lRow("GameType") = lData.GameType
                 lRow("Round") = lData.Round
                 lRow("DivisionName") = lData.DivisionName
@@ -163,7 +163,7 @@ Public Class GameReportViewer
             For Each lData In ltemp
                 lRow = ivDataNoBYes.Tables("GamesTable").NewRow
                 lRow("PlayingArea") = lData.PlayingArea
-                lRow("GameTime") = lData.GameTime
+                lRow("GameTime") = IIf(lData.GameTime = Nothing, DBNull.Value, lData.GameTime)
                 lRow("GameType") = lData.GameType
                 lRow("Round") = lData.Round
                 lRow("DivisionName") = lData.DivisionName
@@ -174,6 +174,7 @@ Public Class GameReportViewer
                 ivDataNoByes.Tables("GamesTable").Rows.Add(lRow)
             Next
         Catch eX As Exception
+            MessageBox.Show(eX.Message)
         End Try
     End Sub
 
@@ -190,8 +191,8 @@ Public Class GameReportViewer
         Dim ltemp As GameData
         For lInd1 = 0 To pDataArray.Count - 2
             For lInd2 = lInd1 + 1 To pDataArray.Count - 1
-                If pDataArray(lInd2).GameTime IsNot Nothing Then
-                    If pDataArray(lInd1).GameTime Is Nothing OrElse CDate(pDataArray(lInd1).GameTime) > CDate(pDataArray(lInd2).GameTime) Then
+                If CDate(pDataArray(lInd2).GameTime) <> Date.MinValue Then
+                    If CDate(pDataArray(lInd1).GameTime) = Date.MinValue OrElse CDate(pDataArray(lInd1).GameTime) > CDate(pDataArray(lInd2).GameTime) Then
                         ltemp = pDataArray(lInd1)
                         pDataArray(lInd1) = pDataArray(lInd2)
                         pDataArray(lInd2) = ltemp

@@ -43,7 +43,7 @@ Public Class ReportTests
 
     ''' <summary>Asserts the rows come in the order of the keys (area, time, division by column).</summary>
     Private Shared Sub assertOrder(ByVal pRows As List(Of Object()), ByVal ParamArray pColumns() As Integer)
-        Dim lKey As Func(Of Object(), String) = Function(r) String.Join("|", pColumns.Select(Function(i) If(TypeOf r(i) Is Date, CDate(r(i)).ToString("yyyyMMddHHmm"), CStr(r(i)))))
+        Dim lKey As Func(Of Object(), String) = Function(r) String.Join(vbTab, pColumns.Select(Function(i) If(TypeOf r(i) Is Date, CDate(r(i)).ToString("yyyyMMddHHmm"), r(i).ToString())))
         Assert.Equal(pRows.OrderBy(lKey, StringComparer.Ordinal).Select(lKey), pRows.Select(lKey))
     End Sub
 
@@ -74,7 +74,7 @@ Public Class ReportTests
                 For Each r In lRows
                     Dim lGame As Game = game(r(4), r(5))
                     Assert.Equal(If(lGame.isScheduled, lGame.getTimeSlot.getField.Name, "Unassigned"), CStr(r(0)))
-                    Assert.Equal(If(lGame.isScheduled, lGame.getTimeSlot.getTime, Nothing), CDate(r(1)))
+                    Assert.Equal(If(lGame.isScheduled, CObj(lGame.getTimeSlot.getTime), DBNull.Value), r(1))
                     Assert.Equal(score(r(4), r(5), r(7)), r(8))
                     Assert.True(lLayout < 3 Or CStr(r(2)) = "pool play")
                 Next
