@@ -228,9 +228,9 @@ Module HTMLFactory
         ' bracket rounds gives i = 4, 5, 6.
         For i = lPoolOffSet To pDivision.getBracket().getNumRounds() + CShort(lPoolOffSet - 1S)
             lHTML &= "<TD BGCOLOR=#333333>"
-            ' On a double elimination consolation level, no round label is written when i is at
-            ' least getNumRounds - 1.
-            If Not (pLevel = 2 And i >= (pDivision.getBracket.getNumRounds - 1) And _
+            ' On a double elimination consolation level, no round label is written for the last
+            ' two bracket rounds, counted after the pool offset.
+            If Not (pLevel = 2 And i >= (pDivision.getBracket.getNumRounds + CShort(lPoolOffSet - 1S) - 1S) And _
                     pDivision.getBracket.getBracketType = BRACKET_TYPE.DOUBLE_ELIM) Then
                 lHTML &= "<CENTER><FONT COLOR=#cccccc><H3> Round " & CStr(i) & "</H3>"
 
@@ -241,6 +241,8 @@ Module HTMLFactory
                 End If
 
                 lHTML &= "</FONT></CENTER></TD>"
+            Else
+                lHTML &= "</TD>"
             End If
 
             lAddStarts.Add(0)       ' array used to track where we are at in a round to place a condensed bracket node in the next round.
