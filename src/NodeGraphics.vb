@@ -201,5 +201,7 @@ Public Class NodeGraphics
             lStrValue = "Game #" & ivNode.getGame.getID
             BracketImageFactory.drawString(lImageGraphics, CInt(ivVertPointA.X - 75), CInt(lYvalue - BracketImageFactory.DETAIL_FONT_SIZE), lStrValue, BracketImageFactory.DETAIL_FONT_SIZE, StringAlignment.Center, StringAlignment.Far, FontStyle.Regular)
         End If
+        lBlackPen.Dispose()
+        lImageGraphics.Dispose()
     End Sub
 End Class
