@@ -320,6 +320,8 @@ Public Class PlacementConstraints
                     ' on one day.
                     If lvGameNode.isFromPool Then
                         'Handle if games are being played from pools generating them
+                        lvPreviousNodesTeam1Count = Nothing
+                        lvPreviousNodesTeam2Count = Nothing
 
                         If lvGameNode.getPreviousTopPool Is Nothing = False Then
                             lvPreviousNodesRGC = lvGameNode.getPreviousTopPool.getRoundGamesCollection()
@@ -503,7 +505,7 @@ SkipInnerCode:
             If lvRoundType = ROUND_TYPE.WINNERS_BRACKET And lvMaxLevel1Thread Is Nothing = False Then
                 lvCounter = 0
                 For Each lvGame In lvMaxLevel1Thread
-                    If lvGamesPlayedOnDay.Count > 0 Then lvLoggingString += ", "
+                    If lvCounter = 0 And lvGamesPlayedOnDay.Count > 0 Then lvLoggingString += ", "
                     lvCounter += 1
                     If lvCounter <= lvMaxLevel1Count Then
                         lvLoggingString += shortGameToString(lvGame)
@@ -513,7 +515,7 @@ SkipInnerCode:
             ElseIf lvRoundType = ROUND_TYPE.CONSOLATION_BRACKET And lvMaxLevel2Thread Is Nothing = False Then
                 lvCounter = 0
                 For Each lvGame In lvMaxLevel2Thread
-                    If lvGamesPlayedOnDay.Count > 0 Then lvLoggingString += ", "
+                    If lvCounter = 0 And lvGamesPlayedOnDay.Count > 0 Then lvLoggingString += ", "
                     lvCounter += 1
                     If lvCounter <= lvMaxLevel2Count Then
                         lvLoggingString += shortGameToString(lvGame)
@@ -570,10 +572,10 @@ SkipInnerCode:
     End Function
 
     ''' <summary>
-    ''' Depth-first walk to earlier nodes that returns one game list per route. The top branch gets
-    ''' a clone of the path so far, while the bottom branch extends the same list, so routes stay
-    ''' separate. A node missing either previous node ends a route and adds its path. Example: node
-    ''' A with leaf previous nodes B and C yields [A, B] and [A, C]; Nothing yields an empty list.
+    ''' Depth-first walk to earlier nodes that returns one game list per route. Each branch gets
+    ''' a clone of the path so far, so routes stay separate. A node missing either previous node
+    ''' ends a route and adds its path. Example: node A with leaf previous nodes B and C yields
+    ''' [A, B] and [A, C]; Nothing yields an empty list.
     ''' </summary>
     Private Function getBackwardBracketGameThreads(ByVal pNode As BracketNode, ByVal pGameThread As ArrayList) As ArrayList
 
@@ -594,7 +596,7 @@ SkipInnerCode:
 
             lvNextNode = pNode.getPreviousBottomNode
             If lvNextNode Is Nothing = False Then
-                lvRval.AddRange(getBackwardBracketGameThreads(lvNextNode, pGameThread))
+                lvRval.AddRange(getBackwardBracketGameThreads(lvNextNode, CType(pGameThread.Clone, ArrayList)))
             Else
                 lvFlag = True
             End If
