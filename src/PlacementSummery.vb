@@ -257,6 +257,7 @@ Public Class PlacementSummery
         ' is paused or complete.
         bracketViewDialog.setDivision(ivDivision)
         bracketViewDialog.ShowDialog()
+        bracketViewDialog.Dispose()
     End Sub
 
     Private Sub ViewTimeslotsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewTimeslotsButton.Click
@@ -264,6 +265,7 @@ Public Class PlacementSummery
         fieldReportView = New FieldReportViewer
         AppController.mousePointerToHourGlass()
         fieldReportView.ShowDialog()
+        fieldReportView.Dispose()
     End Sub
 
 End Class
