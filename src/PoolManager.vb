@@ -692,7 +692,7 @@ Public Class PoolManager
                                     End If
                                 ElseIf wGames.getGameState = GAME_STATE.AWAY_WIN Then
                                     If wComp.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
-                                        wComp.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getAwayTeam)
+                                        wComp.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getHomeTeam)
                                     End If
                                     If Not wPoolSR.Head2Head(wGames.getAwayTeam.getID) Is Nothing Then
                                         wPoolSR.Head2Head.Remove(wGames.getAwayTeam.getID)
@@ -708,7 +708,7 @@ Public Class PoolManager
                                     End If
                                 ElseIf wGames.getGameState = GAME_STATE.AWAY_WIN Then
                                     If wPoolSR.Head2Head(wGames.getHomeTeam.getID) Is Nothing Then
-                                        wPoolSR.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getAwayTeam)
+                                        wPoolSR.Head2Head.Add(wGames.getHomeTeam.getID, wGames.getHomeTeam)
                                     End If
                                     If Not wComp.Head2Head(wGames.getAwayTeam.getID) Is Nothing Then
                                         wComp.Head2Head.Remove(wGames.getAwayTeam.getID)
