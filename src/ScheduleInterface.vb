@@ -100,7 +100,9 @@ Public Class ScheduleInterface
             Me.RoundList.Items.Add("Round " & inRound)
         Next
 
-        Me.RoundList.SelectedIndex = 0
+        If Me.RoundList.Items.Count > 0 Then
+            Me.RoundList.SelectedIndex = 0
+        End If
 
     End Sub
 
@@ -442,7 +444,7 @@ Public Class ScheduleInterface
                 Me.ContextMenu1.MenuItems(2).Enabled = False
             End If
 
-            Dim inPoint As Point = Me.PointToClient(New Point(Me.Location.X + e.X, Me.Location.Y + e.Y))
+            Dim inPoint As Point = New Point(e.X, e.Y)
 
             Me.ContextMenu1.Show(GameListView, inPoint)
 
