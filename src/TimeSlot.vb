@@ -111,7 +111,7 @@ Public Class TimeSlot
                 .CommandText &= " VALUES (?,?,?,?,?,?)"
                 .Parameters.AddWithValue("@FieldOpeningID", CInt(pFieldOpeningID))
                 .Parameters.AddWithValue("@FieldID", CInt(ivField.ID))
-                .Parameters.AddWithValue("@StartTime", Format("g", ivTime))
+                .Parameters.AddWithValue("@StartTime", Format(ivTime, "g"))
                 .Parameters.AddWithValue("@Round", CInt(getRound()))
                 .Parameters.AddWithValue("@RoundType", CInt(getRoundType()))
                 .Parameters.AddWithValue("@GameID", lvGameId)
@@ -134,7 +134,7 @@ Public Class TimeSlot
             lvReader = lvOleCommand.ExecuteReader()
             Dim lvMatchFound As Boolean = False
             While lvReader.Read And Not lvMatchFound
-                If (Format("g", lvReader.Item("StartTime")).CompareTo(Format("g", ivTime))) = 0 Then
+                If (Format(lvReader.Item("StartTime"), "g").CompareTo(Format(ivTime, "g"))) = 0 Then
                     lvMatchFound = True
                     Me.setID(lvReader.Item("ID"))
                 End If
@@ -159,7 +159,7 @@ Public Class TimeSlot
                 .Parameters.AddWithValue("@ID", getID())
                 .Parameters.AddWithValue("@FieldOpeningID", CInt(pFieldOpeningID))
                 .Parameters.AddWithValue("@FieldID", CInt(ivField.ID))
-                .Parameters.AddWithValue("@StartTime", Format("g", ivTime))
+                .Parameters.AddWithValue("@StartTime", Format(ivTime, "g"))
                 .Parameters.AddWithValue("@Round", CInt(getRound()))
                 .Parameters.AddWithValue("@RoundType", CInt(getRoundType()))
                 .Parameters.AddWithValue("@GameID", lvGameId)

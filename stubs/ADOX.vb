@@ -52,12 +52,13 @@ Namespace Global.ADOX
     End Class
 
     ' Holds the column definitions in SQLite's dialect. BIT and INT make Mono.Data.Sqlite
-    ' return Boolean and Integer; dates are kept as the text the program writes. SQLite text
-    ' has no fixed size, so pSize is not used.
+    ' return Boolean and Integer; dates are kept as the text the program writes, in DATETEXT
+    ' columns that the OleDb reader returns as dates. SQLite text has no fixed size, so pSize
+    ' is not used.
     Public Class Columns
         Inherits List(Of String)
 
-        Private Shared ReadOnly ivSqliteTypes() As String = {"BIT", "TEXT", "INT", "TEXT"}
+        Private Shared ReadOnly ivSqliteTypes() As String = {"BIT", "DATETEXT", "INT", "TEXT"}
 
         Public Sub Append(ByVal pName As String, ByVal pType As DataTypeEnum, Optional ByVal pSize As Integer = 0)
             Add(pName & " " & ivSqliteTypes(pType))

@@ -85,9 +85,9 @@ Namespace Global.System.Data.OleDb
                 ' ID AUTOINCREMENT PRIMARY KEY becomes ID INTEGER PRIMARY KEY AUTOINCREMENT.
                 lSql = Regex.Replace(lSql, "\bAUTOINCREMENT PRIMARY KEY\b", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
                 lSql = Regex.Replace(lSql, "\bNumber\b", "INT", RegexOptions.IgnoreCase)
-                ' The program writes dates as text and converts them back itself; a SQLite date
-                ' column would make Mono.Data.Sqlite parse that text as an ISO date.
-                lSql = Regex.Replace(lSql, "\bDate\b", "TEXT", RegexOptions.IgnoreCase)
+                ' The program writes dates as text; a SQLite date column would make Mono.Data.Sqlite
+                ' parse that text as an ISO date, so the reader turns DATETEXT back into a Date.
+                lSql = Regex.Replace(lSql, "\bDate\b", "DATETEXT", RegexOptions.IgnoreCase)
             End If
             toSqlite = New SqliteCommand(lSql, Connection.ivSqlite)
             For Each lParameter As OleDbParameter In Parameters
@@ -109,9 +109,11 @@ Namespace Global.System.Data.OleDb
             Return ivReader.Read()
         End Function
 
+        ' A Date column comes back as a Date, as Jet gives it.
         Default Public ReadOnly Property Item(ByVal pName As String) As Object
             Get
-                Return ivReader(pName)
+                Item = ivReader(pName)
+                If TypeOf Item Is String AndAlso ivReader.GetDataTypeName(ivReader.GetOrdinal(pName)) = "DATETEXT" Then Item = CDate(Item)
             End Get
         End Property
 
