@@ -112,6 +112,7 @@ Public Class TimeSlotLocator
         'and playoff round.
         'With -1 we look for these. NOTE that as of 6/12/2002 if pRound <> TS round it
         ' won't appear in the list
+        If Not (pRound = -1 And pType = ROUND_TYPE.UNDEFINED) Then
         For Each lOpening In pField.getFieldOpenings.getByRoundAndType(-1, ROUND_TYPE.UNDEFINED, ivDivision)
             For Each lSlot In lOpening.getTimeSlots
                 If lSlot.isAssigned Then
@@ -122,6 +123,7 @@ Public Class TimeSlotLocator
                 End If
             Next
         Next
+        End If
 
         Return lUsedSlots
     End Function
@@ -160,6 +162,7 @@ Public Class TimeSlotLocator
 
 
         'All fieldopenings 
+        If Not (pRound = -1 And pType = ROUND_TYPE.UNDEFINED) Then
         For Each lOpening In pField.getFieldOpenings.getByRoundAndType(-1, ROUND_TYPE.UNDEFINED, ivDivision)
             For Each lSlots In lOpening.getTimeSlots
                 If lSlots.getRound = pRound And isSameRoundType(lSlots.getRoundType, pType) Then
@@ -167,6 +170,7 @@ Public Class TimeSlotLocator
                 End If
             Next
         Next
+        End If
 
         Return lAllSlots
     End Function
