@@ -374,6 +374,9 @@ Public Class TimeslotForm
             End If
         Next lOpening
 
+        ' Return the current cell to the header row so no data row counts as selected after a redraw.
+        FieldOpenGrid.Row = 0
+
         displayRoundSummery()
     End Sub ' displayRoundInfo
 
