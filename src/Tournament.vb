@@ -146,17 +146,25 @@ Public Class Tournament
         cmd.Connection = pOleConnection
         cmd.CommandText = "SELECT * FROM TOURNAMENT"
         Dim dr As OleDbDataReader = cmd.ExecuteReader
-        dr.Read()
-        setName(dr.Item("Name").Trim())
-        Dim divCtr As Short = dr.Item("DivIDCounter")
-        Dim typeOfField As String = dr.Item("FieldType").Trim()
-        ' Font sizes are read only for files stored by version 1.65 or later, compared as strings;
-        ' older files keep the current values.
-        If [Global].ivStoredVersion >= "1.65" Then
-            BracketImageFactory.TEAM_FONT_SIZE = dr.Item("TeamFontSize")
-            BracketImageFactory.DETAIL_FONT_SIZE = dr.Item("DetailFontSize")
-        End If
-        dr.Close()
+        Dim divCtr As Short
+        Dim typeOfField As String
+        Try
+            dr.Read()
+            setName(dr.Item("Name").Trim())
+            divCtr = dr.Item("DivIDCounter")
+            typeOfField = dr.Item("FieldType").Trim()
+            ' Font sizes are read only for files stored by version 1.65 or later, compared as strings;
+            ' older files keep the current values.
+            If [Global].ivStoredVersion >= "1.65" Then
+                BracketImageFactory.TEAM_FONT_SIZE = dr.Item("TeamFontSize")
+                BracketImageFactory.DETAIL_FONT_SIZE = dr.Item("DetailFontSize")
+            End If
+            dr.Close()
+        Catch
+            dr.Close()
+            cmd.Dispose()
+            Throw
+        End Try
         cmd.CommandText = "SELECT * FROM DIVISIONS"
         dr = cmd.ExecuteReader
         Dim div As Division
