@@ -49,7 +49,7 @@ Public Class TeamCollection
         Dim intCtr, intEnd, intStart As Short
         intStart = Me.List.Count
         intEnd = Me.List.Count - pCount + 1
-        ivDivision.setDirty(True)
+        getDivision.setDirty(True)
         For intCtr = intStart To intEnd Step -1
             Me.List.Remove(getTeamBySeed(intCtr))
         Next
@@ -61,7 +61,7 @@ Public Class TeamCollection
     Public Sub addNewTeams(ByVal pCount As Short)
         If pCount < 1 Then Exit Sub
         Dim intCtr, intStart, intEnd As Short
-        ivDivision.setDirty(True)
+        getDivision.setDirty(True)
         intStart = Me.List.Count + 1
         intEnd = Me.List.Count + pCount
         Dim nt As Team
@@ -199,16 +199,19 @@ Public Class TeamCollection
         cmd.CommandText = "SELECT * FROM TEAMS WHERE DivisionID = " & CStr(Me.getDivision.getID)
         Dim dr As OleDbDataReader = cmd.ExecuteReader
         Dim tm As Team
-        While dr.Read()
-            tm = New Team
-            tm.setID(dr.Item("ID"))
-            tm.Name = dr.Item("Name").Trim()
-            ' The stored seed is converted to Short to match the Seed property.
-            tm.Seed = CType(dr.Item("Seed"), Short)
-            addExistingTeam(tm)
-        End While
-        dr.Close()
-        cmd.Dispose()
+        Try
+            While dr.Read()
+                tm = New Team
+                tm.setID(dr.Item("ID"))
+                tm.Name = dr.Item("Name").Trim()
+                ' The stored seed is converted to Short to match the Seed property.
+                tm.Seed = CType(dr.Item("Seed"), Short)
+                addExistingTeam(tm)
+            End While
+        Finally
+            dr.Close()
+            cmd.Dispose()
+        End Try
     End Sub
 End Class
 Public Class Team
