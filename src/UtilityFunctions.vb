@@ -19,7 +19,7 @@ Module UtilityFunctions
     ''' <summary>
     ''' Declared with an ANSI alias, so the file path is marshalled as an ANSI string.
     ''' </summary>
-    Private Declare Function HTMLHelp_BaseCall Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hWnd As Integer, ByVal lpHelpFile As String, ByVal wCommand As Long, ByVal dwData As Long) As Long
+    Private Declare Function HTMLHelp_BaseCall Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hWnd As Integer, ByVal lpHelpFile As String, ByVal wCommand As Integer, ByVal dwData As Integer) As Integer
     Private Declare Function GetSystemMetrics Lib "user32.dll" (ByVal nIndex As Integer) As Integer
 
     ''' <summary>
@@ -992,7 +992,7 @@ ByVal ValueName As String) As String
     ''' <summary>
     ''' Scans every opening of the round for the division across all fields. Each date is joined
     ''' with its close time by formatting both as text and parsing the result back with CDate. The
-    ''' comparison keeps the smallest of these date-times, and the default Date (CDate(Nothing)) is
+    ''' comparison keeps the largest of these date-times, and the default Date (CDate(Nothing)) is
     ''' both the "nothing yet" marker and the result when no opening exists.
     ''' </summary>
     Public Function getRoundEndTime(ByVal pRound As Short, ByVal pFields As FieldCollection, ByVal pDivision As Division) As Date
@@ -1007,7 +1007,7 @@ ByVal ValueName As String) As String
                 ' empty marker, so it is overwritten by the next opening.
                 If lResult = CDate(Nothing) Then
                     lResult = lTest
-                ElseIf lResult.CompareTo(lTest) > 0 Then
+                ElseIf lResult.CompareTo(lTest) < 0 Then
                     lResult = lTest
                 End If
             Next

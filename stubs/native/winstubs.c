@@ -19,7 +19,7 @@ int32_t GetSystemMetrics(int32_t nIndex)
 }
 
 /* There is no help viewer on Linux and the .chm files are not shipped: open no window, return 0. */
-int64_t HtmlHelpA(int32_t hWnd, const char *lpHelpFile, int64_t wCommand, int64_t dwData)
+int32_t HtmlHelpA(int32_t hWnd, const char *lpHelpFile, int32_t wCommand, int32_t dwData)
 {
     return 0;
 }
