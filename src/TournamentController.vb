@@ -335,7 +335,9 @@ Public Class TournamentController
       If ivCurrDiv.hasBracket Then
          ' The bracket is drawn at full size into the cache and then scaled by the current
          ' ivZoomFactor. A redraw after a submit or a font change therefore keeps the chosen zoom.
+         Dim lOldCache As Image = ivImageCache
          ivImageCache = BracketImageFactory.drawBracket(ivCurrDiv)
+         If lOldCache IsNot Nothing Then lOldCache.Dispose()
          setScaledCachedImage()
       Else
          ' Clearing the picture lets setBracketPanelSize fall back to the window size instead of
@@ -363,13 +365,16 @@ Public Class TournamentController
       lGraph.DrawImage(ivImageCache, New Rectangle(0, 0, CInt(ivImageCache.Width * ivZoomFactor), _
                                              CInt(ivImageCache.Height * ivZoomFactor)), _
                                       0, 0, ivImageCache.Width, ivImageCache.Height, GraphicsUnit.Pixel)
+      lGraph.Dispose()
       ' set the first dimension of the PictureBox to the (new) PictureBox image size
       Me.BracketImage.Width = lNewBmp.Width
       ' Sizing the PictureBox to the scaled bitmap lets the AutoScroll BracketDisplayPanel scroll
       ' across the whole picture.
       Me.BracketImage.Height = lNewBmp.Height
       ' assign the new image to the PictureBox image
+      Dim lOldImage As Image = BracketImage.Image
       BracketImage.Image = lNewBmp
+      If lOldImage IsNot Nothing Then lOldImage.Dispose()
    End Sub
 
    ''' <summary>
