@@ -249,6 +249,21 @@ Public Class ControllerTests
         Assert.Matches("Team 2</FONT></TD><TD ALIGN=RIGHT> 0<BR>.*<B> Team 3 </B></FONT></TD><TD ALIGN=RIGHT> 4<BR>", lRead("bracket"))
         Assert.Matches("Team 1</TD>.*Team 8</TD>.*8 - 0.*Home Win", lRead("pool"))
         Assert.Matches("1st.*Team 6.*2-1-0.*2nd.*Team 3.*2-0-1.*3rd.*Team 1.*4th.*Team 2.*---", lRead("rank"))
+        ' A pool choice is unchecked when a division without pools is picked, so Export asks for a
+        ' type (the program's message) instead of a file.
+        Dim lOther As New ExportHTML
+        Dim lScript As New DialogScript(Sub(f)
+                                            lOther.PoolRadioButton.Checked = True
+                                            lOther.DivList.SelectedIndex = 1
+                                            f.BeginInvoke(New Action(Sub()
+                                                                         lOther.ExportButton.PerformClick()
+                                                                         lOther.Close()
+                                                                     End Sub))
+                                        End Sub)
+        Using lScript
+            lOther.ShowDialog()
+        End Using
+        Assert.Equal("MessageBoxForm: Tournament | OK", lScript.Shown.Last())
     End Sub
 
     ''' <summary>

@@ -137,6 +137,16 @@ Public Class ManualTests
         Assert.Equal("1:  , 2:  , " & at(0, 8) & ", " & at(0, 9), shown(s))
     End Sub
 
+    ''' <summary>A pool game moved to the clipboard leaves its pool slot there, listed once.</summary>
+    <Fact>
+    Public Sub APoolGamesFreedSlotIsListedOnce()
+        Builder.newTournament("Manual")
+        Builder.newDivision(Builder.wizard("Pools", "PoolRadioBt", 6, "AdvancedRB"))
+        [Global].AppController.switchToMode(APPLICATION_MODE.GAME_INTERFACE)
+        toClipboard([Global].AppController.getMom().MdiChildren.OfType(Of ScheduleInterface)().Single(), 1)
+        Assert.Single(clipBoard().ClipBoardList.Items)
+    End Sub
+
     <Fact>
     Public Sub CreateNewTimeSlotAddsItToTheClipboard()
         Dim s As ScheduleInterface = schedule()

@@ -1,4 +1,15 @@
 Public Class StartTests
+    ''' <summary>Tournament.exe run with an argument of two characters starts and stays up.</summary>
+    <Fact>
+    Public Sub StartsWithAShortArgument()
+        Dim lStart As New ProcessStartInfo("mono", """" & GetType(ApplicationController).Assembly.Location & """ -v") With {.UseShellExecute = False}
+        lStart.EnvironmentVariables("HOME") = IO.Path.GetDirectoryName(tempFile("x"))
+        Using lProgram As Process = Process.Start(lStart)
+            Assert.False(lProgram.WaitForExit(10000))
+            lProgram.Kill()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub StartShowsTheIntroWithTheTrialDaysLeft()
         Dim lApp As ApplicationController = startProgram()

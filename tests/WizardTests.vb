@@ -69,6 +69,44 @@ Public Class WizardTests
         assertWithinRules(lDivision)
     End Sub
 
+    ''' <summary>Remove on the time slot page takes a row the user picked, not the row the grid drew last.</summary>
+    <Fact>
+    Public Sub RemoveOnTheTimeslotPageTakesOnlyAPickedOpening()
+        Builder.newTournament("Cup")
+        Dim lPage As Action(Of Form) = Builder.wizard("Open", "BracketRadioBt", 4, "AdvancedRB")
+        Dim lLeft As New List(Of String)
+        Builder.newDivision(Sub(f)
+                                Dim t As TimeslotForm = TryCast(f, TimeslotForm)
+                                If t IsNot Nothing AndAlso lLeft.Count = 0 Then
+                                    Builder.addOpening(t.MonthCalendar1, t.AxDTPicker1, t.AxDTPicker2, t.AddButton, Day1.AddHours(8), 2)
+                                    t.RemoveButton.PerformClick()
+                                    lLeft.Add(t.WinAvailLabel.Text)
+                                    t.FieldOpenGrid.Row = 1
+                                    t.RemoveButton.PerformClick()
+                                    lLeft.Add(t.WinAvailLabel.Text)
+                                End If
+                                lPage(f)
+                            End Sub)
+        Assert.Equal({"2", "0"}, lLeft)
+    End Sub
+
+    ''' <summary>A single play area renamed on its first visit keeps its name when the page is shown again.</summary>
+    <Fact>
+    Public Sub ARenamedSinglePlayAreaKeepsItsName()
+        Dim lApp As ApplicationController = startProgram()
+        Using New DialogScript(DialogScript.click("NextButton"),
+                               Sub(f)
+                                   CType(f, FieldSetup).FieldNameDataGrid(0, 1) = "Centre Court"
+                                   CType(f, FieldSetup).NextButton.PerformClick()
+                               End Sub)
+            lApp.getMom().MdiChildren.OfType(Of Intro)().Single().NewButton.PerformClick()
+        End Using
+        Using New DialogScript(DialogScript.click("NextButton"))
+            Builder.divisionManager().SettingsButton.PerformClick()
+        End Using
+        Assert.Equal({"Centre Court"}, [Global].ivTournament.getFieldCollection().Cast(Of Field).Select(Function(a) a.Name))
+    End Sub
+
     <Fact>
     Public Sub EmptyNameAndZeroGameLengthShowTheProgramsMessages()
         Builder.newTournament("Cup")
