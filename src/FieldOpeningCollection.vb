@@ -59,8 +59,8 @@ Public Class FieldOpeningCollection
     End Function
     Public Sub sortByDate()  'Sorts opening by chronological order
 
-        Dim vSong As FieldOpening
-        Dim vSung As FieldOpening
+        Dim vOpening1 As FieldOpening
+        Dim vOpening2 As FieldOpening
         Dim iMarker1 As Short
         Dim iMarker2 As Short
 
@@ -69,11 +69,11 @@ Public Class FieldOpeningCollection
         ' with equal times are not swapped.
         For iMarker1 = 0 To Count - 2
             For iMarker2 = iMarker1 + 1 To Count - 1
-                vSong = CType(List.Item(iMarker1), FieldOpening)
-                vSung = CType(List.Item(iMarker2), FieldOpening)
-                If Date.Compare(vSong.getOpeningDateTime, vSung.getOpeningDateTime) > 0 Then
-                    List.Item(iMarker1) = vSung
-                    List.Item(iMarker2) = vSong
+                vOpening1 = CType(List.Item(iMarker1), FieldOpening)
+                vOpening2 = CType(List.Item(iMarker2), FieldOpening)
+                If Date.Compare(vOpening1.getOpeningDateTime, vOpening2.getOpeningDateTime) > 0 Then
+                    List.Item(iMarker1) = vOpening2
+                    List.Item(iMarker2) = vOpening1
                 End If
             Next
         Next
