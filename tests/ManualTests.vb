@@ -147,6 +147,41 @@ Public Class ManualTests
         Assert.Single(clipBoard().ClipBoardList.Items)
     End Sub
 
+    ''' <summary>
+    ''' A division without timing, one game given a time by hand: after a settings change, Yes to
+    ''' keeping the times leaves that game in its slot.
+    ''' </summary>
+    <Fact>
+    Public Sub HandTimesStayWhenTheAnswerIsToKeepThem()
+        Builder.newTournament("Manual")
+        Builder.newDivision(Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB"))
+        [Global].AppController.switchToMode(APPLICATION_MODE.GAME_INTERFACE)
+        Dim s As ScheduleInterface = [Global].AppController.getMom().MdiChildren.OfType(Of ScheduleInterface)().Single()
+        newSlot(14)
+        Using New DialogScript(DialogScript.answer(DialogResult.Yes))
+            drag(s, slot(14), s.GameListView, game(s, 1))
+        End Using
+        Dim lGame As Game = game(s, 1).getGame()
+        Assert.True(lGame.isScheduled())
+        [Global].AppController.switchToMode(APPLICATION_MODE.DIVISION_MANAGER)
+        Dim lPage As Action(Of Form) = Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB")
+        Builder.divisionManager().DivisionList.Items(0).Selected = True
+        Using New DialogScript(Enumerable.Repeat(Of Action(Of Form))(
+                Sub(f)
+                    If f.GetType().Name = "MessageBoxForm" Then
+                        f.DialogResult = DialogResult.Yes
+                    ElseIf TypeOf f Is GameLength Then
+                        CType(f, GameLength).GameLengthEdBox.Text = "02:00"
+                        CType(f, GameLength).NextButton.PerformClick()
+                    Else
+                        lPage(f)
+                    End If
+                End Sub, 20).ToArray())
+            Builder.divisionManager().EditButton.PerformClick()
+        End Using
+        Assert.True(lGame.isScheduled())
+    End Sub
+
     <Fact>
     Public Sub CreateNewTimeSlotAddsItToTheClipboard()
         Dim s As ScheduleInterface = schedule()
