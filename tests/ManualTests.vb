@@ -12,11 +12,12 @@ Public Class ManualTests
     ''' From the program's start: tournament "Manual" (two play areas) with division "Open", a
     ''' 4-team single elimination with Round By Round time, placed: games 1 and 2 on area 1 at 8:00
     ''' and 9:00 of Day1, the final (game 3) on To Be Determined at 11:00; To Be Determined 12:00 is
-    ''' left free for round 2. Opens Manual Placement.
+    ''' left free for round 2. Opens Manual Placement. Given pPage, the division is made by that
+    ''' page's answers instead.
     ''' </summary>
-    Private Function schedule() As ScheduleInterface
+    Private Function schedule(Optional ByVal pPage As Action(Of Form) = Nothing) As ScheduleInterface
         Builder.newTournament("Manual")
-        Builder.newDivision(AddressOf openPage)
+        Builder.newDivision(If(pPage, New Action(Of Form)(AddressOf openPage)))
         [Global].AppController.switchToMode(APPLICATION_MODE.GAME_INTERFACE)
         Return [Global].AppController.getMom().MdiChildren.OfType(Of ScheduleInterface)().Single()
     End Function
@@ -140,10 +141,7 @@ Public Class ManualTests
     ''' <summary>A pool game moved to the clipboard leaves its pool slot there, listed once.</summary>
     <Fact>
     Public Sub APoolGamesFreedSlotIsListedOnce()
-        Builder.newTournament("Manual")
-        Builder.newDivision(Builder.wizard("Pools", "PoolRadioBt", 6, "AdvancedRB"))
-        [Global].AppController.switchToMode(APPLICATION_MODE.GAME_INTERFACE)
-        toClipboard([Global].AppController.getMom().MdiChildren.OfType(Of ScheduleInterface)().Single(), 1)
+        toClipboard(schedule(Builder.wizard("Pools", "PoolRadioBt", 6, "AdvancedRB")), 1)
         Assert.Single(clipBoard().ClipBoardList.Items)
     End Sub
 
@@ -153,10 +151,8 @@ Public Class ManualTests
     ''' </summary>
     <Fact>
     Public Sub HandTimesStayWhenTheAnswerIsToKeepThem()
-        Builder.newTournament("Manual")
-        Builder.newDivision(Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB"))
-        [Global].AppController.switchToMode(APPLICATION_MODE.GAME_INTERFACE)
-        Dim s As ScheduleInterface = [Global].AppController.getMom().MdiChildren.OfType(Of ScheduleInterface)().Single()
+        Dim lPage As Action(Of Form) = Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB")
+        Dim s As ScheduleInterface = schedule(lPage)
         newSlot(14)
         Using New DialogScript(DialogScript.answer(DialogResult.Yes))
             drag(s, slot(14), s.GameListView, game(s, 1))
@@ -164,7 +160,6 @@ Public Class ManualTests
         Dim lGame As Game = game(s, 1).getGame()
         Assert.True(lGame.isScheduled())
         [Global].AppController.switchToMode(APPLICATION_MODE.DIVISION_MANAGER)
-        Dim lPage As Action(Of Form) = Builder.wizard("Open", "BracketRadioBt", 4, "NoneRB")
         Builder.divisionManager().DivisionList.Items(0).Selected = True
         Using New DialogScript(Enumerable.Repeat(Of Action(Of Form))(
                 Sub(f)
