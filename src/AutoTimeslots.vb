@@ -85,10 +85,10 @@ Public Class AutoTimeslots : Inherits System.Windows.Forms.Form
 
         For i = 0 To ivTournament.getFieldCollection().Count - 1
             currField = ivTournament.getFieldCollection.item(i)
-            ' When edits were made, this division's openings on the live field get Round -1 before
-            ' the cached copy is copied over the field.
+            ' When edits were made, this division's openings in the cached copy get Round -1 before
+            ' it is copied over the field.
             If ivDirty Then
-                For Each currOpening In currField.getFieldOpenings
+                For Each currOpening In ivFieldCache.item(i).getFieldOpenings
                     If currOpening.getDivision.isEqual(ivDivision) Then
                         currOpening.Round = -1
                     End If

@@ -137,7 +137,7 @@ Friend Module TournamentFactory
 			' CInt and CType.
 			lCommandText = lCommandText & _
 			  "values ('1.70', '" & _
-			  Format("g", lSaveDate) & _
+			  Format(lSaveDate, "g") & _
 			  "', " & CInt(ivApplicationMode) & ")"
 			lCommand.CommandText = lCommandText
 			lCommand.ExecuteNonQuery()
@@ -163,6 +163,8 @@ Friend Module TournamentFactory
 			' A backup exists only when pFile existed before this save; for a new path there
 			' is nothing to restore, and the method returns False without a message.
 			lSuccess = False
+			' The connection is closed first, so the file is free for the restore copy.
+			If lOleConnection IsNot Nothing Then lOleConnection.Close()
 			If UtilityFunctions.doesFileExist(lBackupFile, False) Then
 				File.Copy(lBackupFile, pFile, True)
 				MsgBox("Problem saving " & pFile & ControlChars.Cr & _
